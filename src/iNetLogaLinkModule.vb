@@ -215,7 +215,7 @@ Module iNetLogaLinkModule
                         postValueString &= "&cuid=" & searchCode
 
                     Else
-                        postValueString &= "&plastic_ident =" & searchCode
+                        postValueString &= "&plastic_ident=" & searchCode
                     End If
 
                 Case Else
