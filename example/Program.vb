@@ -117,7 +117,7 @@ Module Program
             Case "close"
                 CloseBill(CInt(args(1)), args(2))
             Case "vdreceipt"
-                Dim dt As DataTable = link.ValueDesign_CashCardInfoForPrintReceipt(CInt(args(1)), COMPUTER_ID, args(2) = "void")
+                Dim dt As DataTable = link.ValueDesign_CashCardInfoForPrintReceipt(CInt(args(1)), COMPUTER_ID, args.Length > 2 AndAlso args(2) = "void")
                 For Each row As DataRow In dt.Rows
                     Console.WriteLine(link.ValueDesign_DisplayCashCardNoForPrintReceipt(CStr(row("CardID"))) & " type " & row("FunctionType") & _
                                       " amount " & row("Amount") & " balance " & row("TotalBalance"))
