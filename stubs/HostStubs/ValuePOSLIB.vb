@@ -328,9 +328,9 @@ Namespace ValuePOSLIB
         End Function
 
         ' Writes op=NAME and every field of the request; an error goes into its ErrCD / ErrMsg.
-        Private Function SendRequest(Of T)(ByVal op As String, ByRef req As T) As Integer
+        Private Function SendRequest(Of T As Structure)(ByVal op As String, ByRef req As T) As Integer
             Dim prefix As String = "v" & op & "Req"
-            Dim boxed As Object = req
+            Dim boxed As ValueType = req
             Dim result As Integer = 0
             Try
                 If writer Is Nothing Then Throw New IOException("Not connected")
@@ -349,9 +349,9 @@ Namespace ValuePOSLIB
         End Function
 
         ' Reads the center's answer into the response's fields; a silent center is a time-out.
-        Private Function ReceiveResponse(Of T)(ByVal op As String, ByRef res As T) As Integer
+        Private Function ReceiveResponse(Of T As Structure)(ByVal op As String, ByRef res As T) As Integer
             Dim prefix As String = "v" & op & "Res"
-            Dim boxed As Object = res
+            Dim boxed As ValueType = res
             Dim result As Integer = 0
             Try
                 If reader Is Nothing Then Throw New IOException("Not connected")
@@ -374,7 +374,7 @@ Namespace ValuePOSLIB
             Return result
         End Function
 
-        Private Shared Sub SetField(ByVal boxed As Object, ByVal name As String, ByVal value As String)
+        Private Shared Sub SetField(ByVal boxed As ValueType, ByVal name As String, ByVal value As String)
             Dim f As FieldInfo = boxed.GetType().GetField(name)
             If f IsNot Nothing AndAlso f.FieldType Is GetType(String) Then f.SetValue(boxed, value)
         End Sub
