@@ -268,7 +268,7 @@ Namespace ValuePOSLIB
         Public vRefResVer As String
     End Structure
     Public Class ValuePOS
-        Private Const TIMEOUT_MS As Integer = 30000
+        Private Const TIMEOUT_MS As Integer = 10000
         Private client As TcpClient
         Private reader As StreamReader
         Private writer As StreamWriter

@@ -33,15 +33,14 @@ Public Class ValueCardService
             ' Numbers shorter than 16 digits are the same card left-padded with zeros.
             cardNo = cardNo.Trim().PadLeft(16, "0"c)
             If Not ledger.Cards.TryGetValue(cardNo, result.Card) Then Return Fail(result, 501, "Card does not exist")
+            ' A card comes into use with its first deposit.
+            If op <> "Deposit" AndAlso Not result.Card.Activated Then Return Fail(result, 504, "Card is not in use yet")
             Select Case op
-                Case "Balance"
-                    If Not result.Card.Activated Then Return Fail(result, 504, "Card is not in use yet")
                 Case "Deposit"
                     result.Card.Activated = True
                     result.Volume = volume
                     NewDeal(result, volume)
                 Case "Withdraw"
-                    If Not result.Card.Activated Then Return Fail(result, 504, "Card is not in use yet")
                     If volume > result.Card.Balance Then Return Fail(result, 503, "Payment exceeds the balance")
                     result.Volume = volume
                     NewDeal(result, -volume)
