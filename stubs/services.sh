@@ -19,7 +19,11 @@ mysql -e "DROP DATABASE IF EXISTS $db; CREATE DATABASE $db CHARACTER SET utf8mb4
   GRANT ALL ON $db.* TO 'pos'@'localhost'; GRANT ALL ON $db.* TO 'pos'@'127.0.0.1';"
 cat "$here/../sql/schema.sql" "$here/host_schema.sql" "$seed" | mysql "$db"
 
-[ -e /tmp/.X99-lock ] || (Xvfb :99 -screen 0 1280x1024x24 > /dev/null 2>&1 &)
+if ! { [ -e /tmp/.X99-lock ] && kill -0 "$(tr -d ' ' < /tmp/.X99-lock)" 2> /dev/null; }; then
+  rm -f /tmp/.X99-lock /tmp/.X11-unix/X99
+  (Xvfb :99 -screen 0 1280x1024x24 > /dev/null 2>&1 &)
+  for i in $(seq 20); do [ -e /tmp/.X11-unix/X99 ] && break; sleep 0.5; done
+fi
 
 cert=$here/.cert
 if [ ! -f "$cert/localhost.pfx" ]; then
