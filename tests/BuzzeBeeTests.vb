@@ -128,6 +128,17 @@ Public Class BuzzeBeeTests
     End Sub
 
     <Fact>
+    Public Sub UnconfirmedAliPayIsReversedAfterTheDeadline()
+        Dim list As New List(Of PaymentDetail_Data)
+        Dim said As String = Console("", Sub() Assert.False(Pay(NewLink(), 1012, WALLET_PAY, 30D, list, "W30000003")))
+        Assert.Contains("การชำระเงินไม่สมบูรณ์", said)
+        Assert.Empty(list)
+        Dim reverse As DataRow = Rows("Select * From BuzzBee_LogInfo Where TransactionID = 1012 AND APIType = 7").Rows(0)
+        Assert.Equal("Success", reverse("Status"))
+        Assert.Equal("300.00", reverse("Balance"))
+    End Sub
+
+    <Fact>
     Public Sub RefusedRefundNeedsAnAuthorisedManualVoid()
         Dim list As New List(Of PaymentDetail_Data)
         Dim link = NewLink()

@@ -36,9 +36,9 @@ Public Class BuzzeBeeService
         ledger.WalletDeals(deal.TransactionID) = deal
         Dim reply As Dictionary(Of String, Object) = DealReply(deal, form)
         ' A payer who confirms in the app leaves the answer open until the POS queries it.
-        reply("status") = If(wallet.ConfirmInApp, "Unknown", "Success")
+        reply("status") = If(wallet.Confirm = "0", "Success", "Unknown")
         reply("footer_name") = wallet.FooterName
-        reply("query_time_limit_seconds") = If(wallet.ConfirmInApp, "60", "")
+        reply("query_time_limit_seconds") = If(wallet.Confirm = "0", "", "60")
         Return Json(reply)
     End Function
 
@@ -59,7 +59,7 @@ Public Class BuzzeBeeService
         If deal Is Nothing Then Return New HttpReply(404, "{""error"":""unknown transaction""}")
         Dim reply As Dictionary(Of String, Object) = DealReply(deal, form)
         reply("status") = "Success"
-        reply("payment_status") = If(deal.Reversed, "Cancel", "Success")
+        reply("payment_status") = If(deal.Reversed, "Cancel", If(deal.Wallet.Confirm = "2", "Unknown", "Success"))
         Return Json(reply)
     End Function
 

@@ -5,7 +5,7 @@ Public Class Wallet
     Public Code As String
     Public Balance As Decimal
     Public FooterName As String
-    Public ConfirmInApp As Boolean
+    Public Confirm As String              ' 0 pays at once, 1 the payer confirms in the app, 2 never confirms
     Public UserID As String
 End Class
 
@@ -76,7 +76,7 @@ Public Class Ledger
                 Case "buzzebee-token"
                     data.BuzzeBeeToken = f(1)
                 Case "wallet"
-                    data.Wallets(f(1)) = New Wallet With {.Code = f(1), .Balance = CDec(Val(f(2))), .FooterName = f(3), .ConfirmInApp = (f(4) = "1"), .UserID = f(5)}
+                    data.Wallets(f(1)) = New Wallet With {.Code = f(1), .Balance = CDec(Val(f(2))), .FooterName = f(3), .Confirm = f(4), .UserID = f(5)}
                 Case "redeem"
                     data.RedeemCodes(f(1)) = f(2)
                 Case "vd-key"
