@@ -21,14 +21,19 @@ End Class
 
 Public Module HttpServer
 
-    ' Serves every connection on its own thread; handler gets the path and the request body.
+    ' Serves every HTTP request on its own thread; handler gets the path and the request body.
     Public Sub Start(ByVal port As Integer, ByVal certificate As X509Certificate2, ByVal handler As Func(Of String, String, HttpReply))
+        Listen(port, Sub(client) Serve(client, certificate, handler))
+    End Sub
+
+    ' Accepts connections on the loopback port and serves each on its own thread.
+    Public Sub Listen(ByVal port As Integer, ByVal serveClient As Action(Of TcpClient))
         Dim listener As New TcpListener(IPAddress.Loopback, port)
         listener.Start()
         Dim acceptThread As New Thread(Sub()
                                            Do
                                                Dim client As TcpClient = listener.AcceptTcpClient()
-                                               Dim worker As New Thread(Sub() Serve(client, certificate, handler))
+                                               Dim worker As New Thread(Sub() serveClient(client))
                                                worker.IsBackground = True
                                                worker.Start()
                                            Loop

@@ -1,7 +1,6 @@
 ' The Value Design cash-card systems on one card ledger: the SOAP service (getBalance, deposit,
 ' withdraw, depositCancel, withdrawCancel) and the card center that ValuePOSLIB talks to over TCP.
 Imports System.IO
-Imports System.Net
 Imports System.Net.Sockets
 Imports System.Security
 Imports System.Xml
@@ -140,18 +139,7 @@ Public Class ValueCardService
 
     ' Serves the ValuePOSLIB line protocol: op=Rem|Dep|Use|CanDep|CanUse and the request's fields.
     Public Sub StartCardCenter(ByVal port As Integer)
-        Dim listener As New TcpListener(IPAddress.Loopback, port)
-        listener.Start()
-        Dim acceptThread As New Threading.Thread(Sub()
-                                                     Do
-                                                         Dim client As TcpClient = listener.AcceptTcpClient()
-                                                         Dim worker As New Threading.Thread(Sub() ServeCenter(client))
-                                                         worker.IsBackground = True
-                                                         worker.Start()
-                                                     Loop
-                                                 End Sub)
-        acceptThread.IsBackground = True
-        acceptThread.Start()
+        HttpServer.Listen(port, AddressOf ServeCenter)
     End Sub
 
     Private Sub ServeCenter(ByVal client As TcpClient)
