@@ -14,8 +14,8 @@ Public Class BuzzeBeeTests
     ' A closed bill: its payment lines as the host saves them in PayDetail.
     Private Sub SaveBill(ByVal transID As Integer, ByVal list As List(Of PaymentDetail_Data))
         For Each p As PaymentDetail_Data In list
-            Exec("Insert INTO PayDetail(TransactionID, ComputerID, PayTypeID, ISFromEDC, Amount, CardHolderName, SmartCardID) VALUES(" & _
-                 transID & ", 1, " & p.PayTypeID & ", " & p.ISFromEDC & ", " & p.PayAmount & ", '" & p.CardHolderName & "', " & p.CardID & ")")
+            Exec("Insert INTO PayDetail(TransactionID, ComputerID, PayTypeID, ISFromEDC, Amount, CardHolderName, SmartCardID) " & _
+                 "VALUES(@0, 1, @1, @2, @3, @4, @5)", transID, p.PayTypeID, p.ISFromEDC, p.PayAmount, p.CardHolderName, p.CardID)
         Next
     End Sub
 

@@ -62,7 +62,7 @@ Public Class CardCenterTests
         Dim silent As New TcpListener(IPAddress.Loopback, 0)
         silent.Start()
         Try
-            Exec("UPDATE ValueDesign_ConfigSetting SET Host_PortNo = '" & CType(silent.LocalEndpoint, IPEndPoint).Port & "'")
+            Exec("UPDATE ValueDesign_ConfigSetting SET Host_PortNo = @0", CStr(CType(silent.LocalEndpoint, IPEndPoint).Port))
             said = Console("", Sub() ValueDesignTests.ShownBalance(NewLink(), ValueDesignTests.CARD))
             Assert.Contains("Time Out 9003", said)
         Finally

@@ -29,14 +29,14 @@ Public Class LogaTests
         Dim member = Search(link, "U5001", resultText)
         Dim memberID As Integer
         Assert.True(link.iNetLoga_AddNewMemberInfoFromLogaToDB(member, memberID))
-        Dim saved As DataRow = Rows("Select * From Members m Join iNetLoga_MemberLink l On m.MemberID = l.MemberID Where m.MemberID = " & memberID).Rows(0)
+        Dim saved As DataRow = Rows("Select * From Members m Join iNetLoga_MemberLink l On m.MemberID = l.MemberID Where m.MemberID = @0", memberID).Rows(0)
         Assert.Equal("0812345678", saved("MemberMobile"))
         Assert.Equal(1, saved("MemberGender"))
         Assert.Equal(New Date(1985, 4, 12), saved("MemberBirthDay"))
         Assert.Equal("PC5001", saved("Loga_PCardID"))
         member.user_info.fname = "Somsak"
         Assert.True(link.iNetLoga_UpdateMemberInfoFromLogaToDB(memberID, member))
-        Assert.Equal("Somsak", Rows("Select MemberFirstName From Members Where MemberID = " & memberID).Rows(0)(0))
+        Assert.Equal("Somsak", Rows("Select MemberFirstName From Members Where MemberID = @0", memberID).Rows(0)(0))
         Dim points As Decimal
         Assert.True(link.iNetLoga_RetreiveCurrentRewardPoint(memberID, points, resultText))
         Assert.Equal(member.point.now, points)
@@ -52,7 +52,7 @@ Public Class LogaTests
         member.user_info.birthday = "1990-01-01"
         Dim memberID As Integer
         Assert.True(NewLink().iNetLoga_AddNewMemberInfoFromLogaToDB(member, memberID))
-        Dim saved As DataRow = Rows("Select * From Members Where MemberID = " & memberID).Rows(0)
+        Dim saved As DataRow = Rows("Select * From Members Where MemberID = @0", memberID).Rows(0)
         Assert.Equal(2, saved("MemberGender"))
         Assert.Equal(201, CStr(saved("MemberAddress1")).Length)
         Assert.Equal(New String("b"c, 100), saved("MemberAddress2"))
@@ -61,7 +61,7 @@ Public Class LogaTests
         member.card.uid = New String("x"c, 300)
         Dim nextID As Integer = CInt(Rows("Select MAX(MemberID) + 1 From Members").Rows(0)(0))
         Assert.False(NewLink().iNetLoga_AddNewMemberInfoFromLogaToDB(member, memberID))
-        Assert.Equal(0, Rows("Select * From Members Where MemberID = " & nextID).Rows.Count)
+        Assert.Equal(0, Rows("Select * From Members Where MemberID = @0", nextID).Rows.Count)
     End Sub
 
     <Fact>

@@ -32,12 +32,23 @@ Module TestHost
         Return New POSLinkToOtherSystem.POSLinkToOtherSystem(DBUtil, Conn(), 1, 1)
     End Function
 
-    Public Function Exec(ByVal sql As String) As Integer
-        Return DBUtil.sqlExecute(sql, Conn())
+    ' SQL whose values are @0, @1, ... in order.
+    Public Function Exec(ByVal sql As String, ByVal ParamArray values As Object()) As Integer
+        Return Command(sql, values).ExecuteNonQuery()
     End Function
 
-    Public Function Rows(ByVal sql As String) As DataTable
-        Return DBUtil.List(sql, Conn())
+    Public Function Rows(ByVal sql As String, ByVal ParamArray values As Object()) As DataTable
+        Dim dt As New DataTable
+        Call New MySqlDataAdapter(Command(sql, values)).Fill(dt)
+        Return dt
+    End Function
+
+    Private Function Command(ByVal sql As String, ByVal values As Object()) As MySqlCommand
+        Dim cmd As New MySqlCommand(sql, Conn())
+        For i As Integer = 0 To values.Length - 1
+            cmd.Parameters.AddWithValue("@" & i, values(i))
+        Next
+        Return cmd
     End Function
 
     ' A setting the library keeps inside: link's ClassGlobalVariable, then the named members.

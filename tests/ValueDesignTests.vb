@@ -28,7 +28,7 @@ Public Class ValueDesignTests
     End Function
 
     Public Shared Function LogOf(ByVal transID As Integer) As DataTable
-        Return Rows("Select * From ValueDesign_LogInfo Where TransactionID = " & transID & " Order By LogID")
+        Return Rows("Select * From ValueDesign_LogInfo Where TransactionID = @0 Order By LogID", transID)
     End Function
 
     <Fact>
@@ -40,7 +40,7 @@ Public Class ValueDesignTests
         Assert.Equal(2, log("FunctionType"))
         Assert.Equal(before + 100D, CDec(log("TotalBalance")))
         Assert.Equal(before + 100D, CDec(ShownBalance(link, CARD)))
-        Assert.Equal(99, Rows("Select AlreadyExportToHQ From ValueDesign_CardNoDetail Where CardNo = '" & CARD & "'").Rows(0)(0))
+        Assert.Equal(99, Rows("Select AlreadyExportToHQ From ValueDesign_CardNoDetail Where CardNo = @0", CARD).Rows(0)(0))
         Dim said As String = Console("", Sub() Assert.False(link.ValueDesign_CanPayThisPayment(Trans(2001), PayTypes(), CASH_CARD_PAY)))
         Assert.Contains("cash card", said)
         Assert.True(link.ValueDesign_CanPayThisPayment(Trans(2099), PayTypes(), CASH_CARD_PAY))
@@ -160,7 +160,7 @@ Public Class ValueDesignTests
         dbTrans.Commit()
         Assert.True(hasToUpdate)
         Assert.Equal("0,2,2", String.Join(",", LogOf(2009).Rows.Cast(Of DataRow).Select(Function(r) r("IsAlreadyVoid"))))
-        Assert.Equal(0, Rows("Select AlreadyExportToHQ From ValueDesign_CardNoDetail Where CardNo = '" & CARD & "'").Rows(0)(0))
+        Assert.Equal(0, Rows("Select AlreadyExportToHQ From ValueDesign_CardNoDetail Where CardNo = @0", CARD).Rows(0)(0))
         Dim receipt As DataTable = link.ValueDesign_CashCardInfoForPrintReceipt(2009, 1, False)
         Assert.Equal(12D, CDec(Assert.Single(receipt.Rows.Cast(Of DataRow))("Amount")))
         Assert.Equal("xxxxxxxxxxxx0001", link.ValueDesign_DisplayCashCardNoForPrintReceipt(CStr(receipt.Rows(0)("CardID"))))
