@@ -1,4 +1,4 @@
-' The BuzzeBee wallet service: pay (and redeem codes), query, refund and reverse, on the ledger.
+' Stand-in for the BuzzeBee wallet service: pay (and redeem codes), query, refund and reverse, on the ledger.
 Imports System.Web.Script.Serialization
 
 Public Class BuzzeBeeService

@@ -1,4 +1,4 @@
-' A small HTTP/1.1 server over TcpListener, plain or TLS, one request per connection.
+' Part of the partner server stand-in: a small HTTP/1.1 server over TcpListener, plain or TLS, one request per connection.
 Imports System.IO
 Imports System.Net
 Imports System.Net.Security

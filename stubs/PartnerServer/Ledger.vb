@@ -1,4 +1,4 @@
-' The partner systems' ledgers, in memory, seeded from a '|'-separated file (see stubs/ledger.txt).
+' Part of the partner server stand-in: the partner systems' ledgers, in memory, seeded from a '|'-separated file (see stubs/ledger.txt).
 Imports System.IO
 
 Public Class Wallet

@@ -1,4 +1,4 @@
-' The iNetLoga loyalty service: sessions, member look-up and sign-up, and points, on the ledger.
+' Stand-in for the iNetLoga loyalty service: sessions, member look-up and sign-up, and points, on the ledger.
 Imports System.Security.Cryptography
 Imports System.Text
 

@@ -1,4 +1,4 @@
-' The Value Design cash-card systems on one card ledger: the SOAP service (getBalance, deposit,
+' Stand-in for the Value Design cash-card systems, on one card ledger: the SOAP service (getBalance, deposit,
 ' withdraw, depositCancel, withdrawCancel) and the card center that ValuePOSLIB talks to over TCP.
 Imports System.IO
 Imports System.Net.Sockets
