@@ -2,7 +2,8 @@
 # Starts what the library needs on this machine, all local:
 #   MariaDB with a fresh database DB (sql/schema.sql, the host tables and SEED),
 #   Xvfb on display :99 for the dialogs,
-#   a certificate for localhost made by openssl and trusted by the system and by Mono,
+#   a certificate for localhost made by openssl and trusted by the system and by Mono (one for the
+#   machine, in /var/lib/poslinktoothersystem, so that every checkout's server shows the same),
 #   the partner server stand-in on LEDGER and the three ports.
 # Usage: stubs/services.sh DB SEED LEDGER HTTPPORT HTTPSPORT CENTERPORT  (after the build)
 set -e
@@ -25,7 +26,7 @@ if ! { [ -e /tmp/.X99-lock ] && kill -0 "$(tr -d ' ' < /tmp/.X99-lock)" 2> /dev/
   for i in $(seq 20); do [ -e /tmp/.X11-unix/X99 ] && break; sleep 0.5; done
 fi
 
-cert=$here/.cert
+cert=/var/lib/poslinktoothersystem
 if [ ! -f "$cert/localhost.pfx" ]; then
   mkdir -p "$cert"
   openssl req -x509 -newkey rsa:2048 -nodes -keyout "$cert/localhost.key" -out "$cert/localhost.crt" -days 3650 \
@@ -38,10 +39,10 @@ if [ ! -f "$cert/localhost.pfx" ]; then
   cert-sync --quiet /etc/ssl/certs/ca-certificates.crt
 fi
 
-pidfile=$here/.partner-$http.pid
-[ -f "$pidfile" ] && kill "$(cat "$pidfile")" 2> /dev/null && sleep 1
+# A partner server already on these ports, from this checkout or another, makes way.
+pkill -f "PartnerServer.exe [^ ]* $http " && sleep 1
+rm -f "$here/.partner-$http.log"
 mono "$here/PartnerServer/bin/Debug/net48/PartnerServer.exe" "$ledger" "$http" "$https" "$center" "$cert/localhost.pfx" \
   > "$here/.partner-$http.log" 2>&1 &
-echo $! > "$pidfile"
 for i in $(seq 30); do grep -q ready "$here/.partner-$http.log" && exit 0; sleep 1; done
 cat "$here/.partner-$http.log"; exit 1
