@@ -84,7 +84,14 @@ Module TestHost
             dialogTimer.Stop()
             Exit Sub
         End If
-        steps.Dequeue()(dialog)
+        ' A step that throws closes its dialog, so the job returns and the test fails instead of hanging.
+        Try
+            steps.Dequeue()(dialog)
+        Catch ex As Exception
+            System.Console.WriteLine("Dialog step failed: " & ex.ToString())
+            steps.Clear()
+            dialog.Close()
+        End Try
     End Sub
 
     Public Function TypeIn(ByVal box As String, ByVal text As String) As Action(Of Form)

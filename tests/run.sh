@@ -9,4 +9,4 @@ sed 's/:18080/:28080/; s/:18443/:28443/; s/18500/28500/' stubs/seed.sql > tests/
 bash stubs/services.sh pos_test tests/bin/seed.sql stubs/ledger.txt 28080 28443 28500
 export DISPLAY=${DISPLAY:-:99} MONO_IOMAP=all
 cd tests/bin/Debug/net48
-mono "$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" Tests.dll -noshadow "$@"
+timeout 1800 mono "$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" Tests.dll -noshadow "$@"
