@@ -43,7 +43,7 @@ Module Program
             If args.Length = 0 Then Continue Do
             If args(0) = "quit" Then Exit Do
             Try
-                RunCommand(args, line)
+                RunCommand(args)
             Catch ex As Exception
                 Console.WriteLine("error: " & ex.Message)
             End Try
@@ -70,7 +70,7 @@ Module Program
         End If
     End Sub
 
-    Private Sub RunCommand(ByVal args As String(), ByVal line As String)
+    Private Sub RunCommand(ByVal args As String())
         Dim ok As Boolean
         Dim resultText As String = ""
         Select Case args(0)
