@@ -48,6 +48,12 @@ CREATE TABLE IF NOT EXISTS BuzzBee_ManualVoidPayDetail (
   VoidStaffID INT, VoidDateTime DATETIME,
   PRIMARY KEY (TransactionID, ComputerID, PayDetailID)
 );
+CREATE TABLE IF NOT EXISTS BuzzBee_SettlementInfo (
+  ShopID INT, SaleDate DATE, SettlementDateTime VARCHAR(50), Merchant VARCHAR(100), MerchantName VARCHAR(255),
+  BranchID VARCHAR(50), BrandID VARCHAR(50), TerminalID VARCHAR(50),
+  TotalRedeemCount INT, TotalPayCount INT, TotalPayAmount DECIMAL(12,2), TotalRefundCount INT, TotalRefundAmount DECIMAL(12,2),
+  TotalEarnPoint DECIMAL(12,2), TotalBurnPoint DECIMAL(12,2), SendFromComputerID INT, InsertDateTime DATETIME
+);
 
 -- iNetLoga
 CREATE TABLE IF NOT EXISTS iNetLoga_ConfigSetting (

@@ -110,17 +110,18 @@ Class BuzzeBeeMySQL
                     " VALUES (" & _
                     shopID & ", " & _
                     saleDate & ", '" & _
+                    ReplaceSuitableStringForSQL(bSettlementData.datetime) & "', '" & _
                     ReplaceSuitableStringForSQL(bSettlementData.merchant) & "', '" & _
                     ReplaceSuitableStringForSQL(bSettlementData.merchantName) & "', '" & _
                     ReplaceSuitableStringForSQL(bSettlementData.branchId) & "', '" & _
                     ReplaceSuitableStringForSQL(bSettlementData.brandId) & "', '" & _
                     ReplaceSuitableStringForSQL(bSettlementData.terminalId) & "', " & _
                     bSettlementData.total_redeem_count & ", " & _
-                    bSettlementData.total_pay_count & "', " & _
+                    bSettlementData.total_pay_count & ", " & _
                     bSettlementData.total_pay_amount & ", " & _
-                    bSettlementData.total_refund_count & "', " & _
+                    bSettlementData.total_refund_count & ", " & _
                     bSettlementData.total_refund_amount & ", " & _
-                    bSettlementData.total_earn_points & "', " & _
+                    bSettlementData.total_earn_points & ", " & _
                     bSettlementData.total_burn_points & ", " & _
                     fromComputerID & ", " & _
                     insertDateTime & ") "

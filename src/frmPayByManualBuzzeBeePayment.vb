@@ -149,7 +149,7 @@ Friend Class frmPayByManualBuzzeBeePayment
     End Sub
 
     Private Function CheckValidDataForBuzzeBeePayment() As Boolean
-        If Trim(txtPayAmount.Text) = "" Then
+        If Trim(txtPayAmount.Text) = "" Or IsNumeric(txtPayAmount.Text) = False Then
             POSAuthorizeAndMessageModule.POSFrontAuthorizeAndMessage.MessageDialog(POSLanguageFunction.GetLanguageText(20, 21, "กรุณาใส่จำนวนเงินด้วย"), POSLanguageFunction.GetLanguageText(20, 20, "เกิดข้อผิดพลาด"), MessageBoxIcon.Exclamation)
             txtPayAmount.Select()
             Return False

@@ -45,6 +45,18 @@ Public Class BuzzeBeeTests
     End Sub
 
     <Fact>
+    Public Sub AmountThatIsNoNumberIsAskedForAgain()
+        For Each payIndex As Integer In {WALLET_PAY, MANUAL_PAY}
+            Dim list As New List(Of PaymentDetail_Data)
+            OnDialog(TypeIn("txtReadCode", "W10000001"), TypeIn("txtPayAmount", "."), Click("cmdSubmitPayment"), _
+                     TypeIn("txtPayAmount", "12.00"), Click("cmdSubmitPayment"), CloseDialog())
+            Dim said As String = Console("", Sub() Assert.True(NewLink().BuzzeBee_PayByWallet(Trans(1013), 12D, PayTypes(), 1, "", payIndex, list)))
+            Assert.Contains("กรุณาใส่จำนวนเงินด้วย", said)
+            Assert.Equal(12D, Assert.Single(list).PayAmount)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub RedeemCodeGivesTheReferenceOnce()
         Dim reference As String = ""
         OnDialog(TypeIn("txtReadCode", "RDM-0001"), Click("cmdSubmit"))
