@@ -81,7 +81,7 @@ CREATE TABLE IF NOT EXISTS iNetLoga_MemberGroupLink (
 CREATE TABLE IF NOT EXISTS ValueDesign_ConfigSetting (
   Host_IPAddress VARCHAR(100),
   Host_PortNo VARCHAR(10),
-  IsUseServiceAPI INT NOT NULL DEFAULT 1,
+  IsUseServiceAPI INT DEFAULT 1,
   API_ServiceURL VARCHAR(255),
   API_AccessKey VARCHAR(100),
   API_PINCode VARCHAR(50),

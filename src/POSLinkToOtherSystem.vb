@@ -168,7 +168,8 @@ Public Class POSLinkToOtherSystem
         Try
             Return ValueDesignSQL.GetTopupOrPaymentLogForVoid(clsVariable.POSDBUtil, clsVariable.POSConn, transID, transComID)
         Catch ex As Exception
-            Return New DataTable
+            ' A failed read is passed on: an empty table would void nothing and report success.
+            Throw
         End Try
     End Function
 

@@ -49,7 +49,6 @@ Module VDLinkModule
             Call WriteValueDesignLogFile(clsVariable, strLog)
 
             resultText = GetLanguageText(73, 1, "ไม่สามารถติดต่อกับ Value Design ได้") & " : " & DLLConnect.vConErrMsg
-            resultText = DLLConnect.vConErrMsg
 
             Return False
         End If
@@ -443,7 +442,7 @@ Module VDLinkModule
         Else
             strLog = "ValueDesign - CheckBalance - Response : CardID : " & cardNo & ", TotalBalance = " & vResult.balanceTotal & _
                      ", BasicBalance = " & vResult.balanceBasic & ", BonusBalance = " & vResult.balanceBonus & _
-                     ", CouponBalance = " & vResult.balanceCoupon & ", PointBalance = " & vResult.balanceCoupon & _
+                     ", CouponBalance = " & vResult.balanceCoupon & ", PointBalance = " & vResult.balancePoint & _
                      ", BasicExpDate = " & Format(vResult.expireDateBasic, "dd/MM/yyy") & ", BonusExpDate = " & Format(vResult.expireDateBonus, "dd/MM/yyy") & _
                      ", CouponExpDate = " & Format(vResult.expireDateCoupon, "dd/MM/yyy") & ", PointExpDate = " & Format(vResult.expireDatePoint, "dd/MM/yyyy")
             Call WriteValueDesignLogFile(clsVariable, strLog)
@@ -635,7 +634,7 @@ Module VDLinkModule
                      ", BonusValue = " & vResult.bonusGiven & ", PointIssue = " & vResult.pointGiven & _
                      ", TotalBalance = " & vResult.balanceTotal & ", BasicBalance = " & vResult.balanceBasic & _
                      ", BonusBalance = " & vResult.balanceBonus & ", CouponBalance = " & vResult.balanceCoupon & _
-                     ", PointBalance = " & vResult.balanceCoupon & _
+                     ", PointBalance = " & vResult.balancePoint & _
                      ", BasicExpDate = " & Format(vResult.expireDateBasic, "dd/MM/yyy") & ", BonusExpDate = " & Format(vResult.expireDateBonus, "dd/MM/yyy") & _
                      ", CouponExpDate = " & Format(vResult.expireDateCoupon, "dd/MM/yyy") & ", PointExpDate = " & Format(vResult.expireDatePoint, "dd/MM/yyyy")
             Call WriteValueDesignLogFile(clsVariable, strLog)
@@ -823,7 +822,7 @@ Module VDLinkModule
                      ", BonusValue = " & vResult.bonusGiven & ", PointIssue = " & vResult.pointGiven & _
                      ", TotalBalance = " & vResult.balanceTotal & ", BasicBalance = " & vResult.balanceBasic & _
                      ", BonusBalance = " & vResult.balanceBonus & ", CouponBalance = " & vResult.balanceCoupon & _
-                     ", PointBalance = " & vResult.balanceCoupon & _
+                     ", PointBalance = " & vResult.balancePoint & _
                      ", BasicExpDate = " & Format(vResult.expireDateBasic, "dd/MM/yyy") & ", BonusExpDate = " & Format(vResult.expireDateBonus, "dd/MM/yyy") & _
                      ", CouponExpDate = " & Format(vResult.expireDateCoupon, "dd/MM/yyy") & ", PointExpDate = " & Format(vResult.expireDatePoint, "dd/MM/yyyy")
             Call WriteValueDesignLogFile(clsVariable, strLog)
@@ -1017,7 +1016,7 @@ Module VDLinkModule
                      ", CancelBonusValue = " & vResult.bonusGiven & ", CancelPointIssue = " & vResult.pointGiven & _
                      ", TotalBalance = " & vResult.balanceTotal & ", BasicBalance = " & vResult.balanceBasic & _
                      ", BonusBalance = " & vResult.balanceBonus & ", CouponBalance = " & vResult.balanceCoupon & _
-                     ", PointBalance = " & vResult.balanceCoupon & _
+                     ", PointBalance = " & vResult.balancePoint & _
                      ", BasicExpDate = " & Format(vResult.expireDateBasic, "dd/MM/yyy") & ", BonusExpDate = " & Format(vResult.expireDateBonus, "dd/MM/yyy") & _
                      ", CouponExpDate = " & Format(vResult.expireDateCoupon, "dd/MM/yyy") & ", PointExpDate = " & Format(vResult.expireDatePoint, "dd/MM/yyyy")
             Call WriteValueDesignLogFile(clsVariable, strLog)
@@ -1029,7 +1028,7 @@ Module VDLinkModule
 
             strUpdateDate = FormatDateTimeForMySQL(GetServerCurrentDateTime(clsVariable.POSDBUtil, clsVariable.POSConn))
             ValueDesignSQL.InsertValueDesignLogInfo(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSShopID, FormatDateForMySQL(clsUtilData.POSCurrentDate), _
-                                CStr(clsUtilData.POSComputerID), transID, transComID, 0, 4, clsVariable.ValueDesign_Config.TerminalID, _
+                                CStr(clsUtilData.POSComputerID), transID, transComID, orderDetailID, 4, clsVariable.ValueDesign_Config.TerminalID, _
                                 vDealInfo.reqId, vResult.receiptNo, vResult.dealNo, vdCancelPOSNo, vdCancelTransNo, cardNo, _
                                 cashCardInfo.Amount, cashCardInfo.BonusAmount, cashCardInfo.PointAmount, cashCardInfo.TotalBalance, _
                                 cashCardInfo.BasicBalance, cashCardInfo.BonusBalance, cashCardInfo.CouponBalance, cashCardInfo.PointBalance, _
@@ -1115,6 +1114,7 @@ Module VDLinkModule
             strLog = "ValueDesign - Use - Request Failed : Result = " & vdResultCode & ", ErrorCode = " & vdRequest.vCanUseReqErrCD & _
                      ", ErrorMessage = " & vdRequest.vCanUseReqErrMsg
             Call WriteValueDesignLogFile(clsVariable, strLog)
+            Call DisconnectFromValueDesign(clsVariable)
             Return False
         End If
 
@@ -1126,6 +1126,7 @@ Module VDLinkModule
                      ", ErrorMessage(Center) = " & vdResponse.vCanUseResEmsg & ", ErrorCode = " & vdResponse.vCanUseResErrCD & _
                      ", ErrorMessage = " & vdResponse.vCanUseResErrMsg
             Call WriteValueDesignLogFile(clsVariable, strLog)
+            Call DisconnectFromValueDesign(clsVariable)
             Return False
         End If
 
@@ -1206,7 +1207,7 @@ Module VDLinkModule
                      ", CancelBonusValue = " & vResult.bonusGiven & ", CancelPointIssue = " & vResult.pointGiven & _
                      ", TotalBalance = " & vResult.balanceTotal & ", BasicBalance = " & vResult.balanceBasic & _
                      ", BonusBalance = " & vResult.balanceBonus & ", CouponBalance = " & vResult.balanceCoupon & _
-                     ", PointBalance = " & vResult.balanceCoupon & _
+                     ", PointBalance = " & vResult.balancePoint & _
                      ", BasicExpDate = " & Format(vResult.expireDateBasic, "dd/MM/yyy") & ", BonusExpDate = " & Format(vResult.expireDateBonus, "dd/MM/yyy") & _
                      ", CouponExpDate = " & Format(vResult.expireDateCoupon, "dd/MM/yyy") & ", PointExpDate = " & Format(vResult.expireDatePoint, "dd/MM/yyyy")
             Call WriteValueDesignLogFile(clsVariable, strLog)

@@ -43,7 +43,8 @@ Public Class ValueDesignConfig_Data
             If IsDBNull(tbConfig.Rows(0)("Host_PortNo")) = True Then tbConfig.Rows(0)("Host_PortNo") = ""
             config.Host_PortNo = tbConfig.Rows(0)("Host_PortNo")
 
-            ' Only a value of 1 turns the service API on; any other value turns it off.
+            ' Only a value of 1 turns the service API on; any other value, or none, turns it off.
+            If IsDBNull(tbConfig.Rows(0)("IsUseServiceAPI")) = True Then tbConfig.Rows(0)("IsUseServiceAPI") = 0
             If tbConfig.Rows(0)("IsUseServiceAPI") = 1 Then config.IsUseServiceAPI = True Else config.IsUseServiceAPI = False
             ' The API fields are read only when the API is on; otherwise they stay "".
             If config.IsUseServiceAPI = True Then

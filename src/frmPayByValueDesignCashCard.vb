@@ -108,7 +108,8 @@ Friend Class frmPayByValueDesignCashCard
 
         ' A MaximumCanPayPrice of zero or less means this payment type has no limit.
         If _dtPaymentType.Rows(_paymentIndex)("MaximumCanPayPrice") > 0 Then
-            dclPayAmount = CDec(txtPayAmount.Text)
+            ' Empty or non-numeric text counts as zero here, as it does below.
+            If IsNumeric(txtPayAmount.Text) Then dclPayAmount = CDec(txtPayAmount.Text)
 
             If dclPayAmount > _dtPaymentType.Rows(_paymentIndex)("MaximumCanPayPrice") Then
                 POSFrontAuthorizeAndMessage.MessageDialog( _
@@ -124,8 +125,7 @@ Friend Class frmPayByValueDesignCashCard
         ' the total due before the later checks read it.
         Call CalculateTotalPayPriceInControl()
 
-        ' CInt rounds before the test, so an amount of 0.40 becomes 0 and is refused here.
-        If CInt(txtPayAmount.Text) <= 0 Then
+        If CDec(txtPayAmount.Text) <= 0 Then
             txtPayAmount.SelectAll()
             Return False
         End If
@@ -154,6 +154,13 @@ Friend Class frmPayByValueDesignCashCard
         Dim ok As Boolean
         Dim dclPayAmount As Decimal
         Dim errMsg As String
+
+        ' A number edited after the last lookup no longer matches the loaded card, so this click
+        ' only looks the new number up and the cashier must press the button again to pay.
+        If Trim(txtCashCardNo.Text) <> currentCashCardDetail.CardID Then
+            Call SearchAndInsertCashCardNo()
+            Exit Sub
+        End If
 
         If CheckValidCashAmountPayment() = False Then Exit Sub
 
@@ -255,7 +262,7 @@ Friend Class frmPayByValueDesignCashCard
         Dim dclCashCardBalance As Decimal
         Dim errMsg As String
 
-        If Trim(txtCashCardNo.Text = "") Then
+        If Trim(txtCashCardNo.Text) = "" Then
             POSFrontAuthorizeAndMessage.MessageDialog( _
                 POSLanguageFunction.GetLanguageText(73, 5, "กรุณาใส่หมายเลข cash card ก่อน"), _
                 POSLanguageFunction.GetLanguageText(73, 4, "ไม่สามารถดำเนินการต่อได้"), _

@@ -12,6 +12,12 @@ Public Class FeatureTests
         Assert.Equal("", Setting(link, "BuzzeBee_Config", "ManualVoidMessage"))
         Assert.Equal("VDTERM0001", Setting(link, "ValueDesign_Config", "TerminalID"))
         Assert.Equal("posuser", Setting(link, "iNetLoga_Config", "UserName"))
+        Exec("UPDATE ValueDesign_ConfigSetting SET IsUseServiceAPI = NULL")
+        Try
+            Assert.False(Setting(NewLink(), "ValueDesign_Config", "IsUseServiceAPI"))
+        Finally
+            Exec("UPDATE ValueDesign_ConfigSetting SET IsUseServiceAPI = 1")
+        End Try
     End Sub
 
     <Fact>

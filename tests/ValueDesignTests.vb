@@ -74,6 +74,19 @@ Public Class ValueDesignTests
     End Sub
 
     <Fact>
+    Public Sub PayDialogChargesOnlyTheCardLookedUp()
+        Const OTHER_CARD As String = "1000000000000004"
+        Dim link = NewLink()
+        Assert.True(Topup(link, 2010, 1, OTHER_CARD, 10D))
+        Dim list As New List(Of PaymentDetail_Data)
+        ' An empty amount is refused; an edited number is looked up before anything is charged.
+        OnDialog(TypeIn("txtCashCardNo", CARD), Click("cmdKeyPadOk"), TypeIn("txtPayAmount", ""), Click("xcmdSubmitPayment"), _
+                 TypeIn("txtCashCardNo", OTHER_CARD), TypeIn("txtPayAmount", "10"), Click("xcmdSubmitPayment"), Click("xcmdSubmitPayment"), CloseDialog())
+        Assert.True(link.ValueDesign_PayByCashCard(Trans(2010), 10D, PayTypes(), 1, "", CASH_CARD_PAY, list))
+        Assert.Equal(OTHER_CARD, Assert.Single(LogOf(2010).Select("FunctionType = 3"))("CardID"))
+    End Sub
+
+    <Fact>
     Public Sub VoidCancelsTheBillsTopupsAndPayments()
         Dim link = NewLink()
         Dim before As Decimal = CDec(ShownBalance(link, CARD))
@@ -86,6 +99,13 @@ Public Class ValueDesignTests
         Assert.Equal(before, CDec(ShownBalance(link, CARD)))
         Assert.Equal(0, link.ValueDesign_GetTopupOrPaymentLogForVoid(2004, 1).Rows.Count)
         Assert.Equal("1,1,0,0", String.Join(",", LogOf(2004).Rows.Cast(Of DataRow).Select(Function(r) r("IsAlreadyVoid"))))
+        ' A failed read is no empty list of deals to void.
+        Exec("RENAME TABLE ValueDesign_LogInfo TO ValueDesign_LogInfo_Off")
+        Try
+            Assert.ThrowsAny(Of Exception)(Function() link.ValueDesign_GetTopupOrPaymentLogForVoid(2004, 1))
+        Finally
+            Exec("RENAME TABLE ValueDesign_LogInfo_Off TO ValueDesign_LogInfo")
+        End Try
     End Sub
 
     <Fact>
