@@ -125,6 +125,7 @@ Module iNetLogaLinkModule
         result = POSTDataToiNetLogaWebServiceAndSaveLogInfo(clsVariable, apiType, url, postValueString, jsonResultString, processResultText)
         If result = False Then
             WriteiNetLogaLogFile(clsVariable, "iNetLog - " & processName & " - Failed : " & processResultText, " ")
+            resultText = processResultText
             Return False
 
         End If
@@ -212,10 +213,10 @@ Module iNetLogaLinkModule
                     postValueString = "uuid=" & clsVariable.iNetLoga_Config.UUID & "&token=" & clsVariable.iNetLoga_Config.Token & _
                                       "&card_id=" & clsVariable.iNetLoga_Config.CardID
                     If tryIdenCodeType = 0 Then
-                        postValueString &= "&cuid=" & searchCode
+                        postValueString &= "&cuid=" & Net.WebUtility.UrlEncode(searchCode)
 
                     Else
-                        postValueString &= "&plastic_ident=" & searchCode
+                        postValueString &= "&plastic_ident=" & Net.WebUtility.UrlEncode(searchCode)
                     End If
 
                 Case Else
@@ -235,6 +236,7 @@ Module iNetLogaLinkModule
                 If tryIdenCodeType = 0 Then
                     notFoundUID = True
                 Else
+                    resultText = msg
                     Return False
 
                 End If
@@ -575,8 +577,9 @@ Module iNetLogaLinkModule
         Select Case apiType
             Case iNetLogaAPI_APIType.AddMember
                 postValueString = "uuid=" & clsVariable.iNetLoga_Config.UUID & "&token=" & clsVariable.iNetLoga_Config.Token & _
-                                  "&card_id=" & clsVariable.iNetLoga_Config.CardID & "&pcard_id=" & memberCode & _
-                                  "&mobile=" & mobileNo & "&fname=" & firstName & "&lname=" & lastName
+                                  "&card_id=" & clsVariable.iNetLoga_Config.CardID & "&pcard_id=" & Net.WebUtility.UrlEncode(memberCode) & _
+                                  "&mobile=" & Net.WebUtility.UrlEncode(mobileNo) & "&fname=" & Net.WebUtility.UrlEncode(firstName) & _
+                                  "&lname=" & Net.WebUtility.UrlEncode(lastName)
                 ' Date.MinValue means no birthday, and the field is then left out. An example of
                 ' the sent value is 1990-05-03, formatted with the invariant culture.
                 If birthDay <> Date.MinValue Then
@@ -585,7 +588,7 @@ Module iNetLogaLinkModule
                 End If
                 ' An empty address is left out of the request.
                 If address <> "" Then
-                    postValueString = postValueString & "&address=" & address
+                    postValueString = postValueString & "&address=" & Net.WebUtility.UrlEncode(address)
                 End If
 
                 postValueString = postValueString & "&remark=add from POS"
@@ -1004,8 +1007,9 @@ Module iNetLogaLinkModule
 
     ''' <summary>
     ''' An address under 255 characters goes whole into address1. A longer one is split just after
-    ''' its last space, with address2 taking at most 255 characters after it. With no space at all,
-    ''' a 600-character address gives 255 + 255 characters and the rest is dropped.
+    ''' its last space within the first 255 characters, with address2 taking at most 255 characters
+    ''' after it. With no space there, a 600-character address gives 255 + 255 characters and the
+    ''' rest is dropped.
     ''' </summary>
     Friend Sub GetAddressFromLogaMemberInfo(ByVal clsVariable As ClassGlobalVariable, ByVal logaMemberInfo As iNetLoga_MemberInfo_Data, _
                                             ByRef address1 As String, ByRef address2 As String)
@@ -1025,7 +1029,7 @@ Module iNetLogaLinkModule
             address2 = ""
 
         Else
-            spacePos = InStrRev(logaAddress, " ")
+            spacePos = InStrRev(logaAddress, " ", 255)
             If spacePos = 0 Then
                 address1 = Mid$(logaAddress, 1, 255)
                 address2 = Mid$(logaAddress, 256, 255)

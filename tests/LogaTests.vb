@@ -16,6 +16,7 @@ Public Class LogaTests
         Dim member = Search(link, "PC5001", resultText)
         Assert.Equal("U5001", member.card.uid)
         Assert.Equal("0812345678", link.iNetLoga_RetreiveMobileNo(member))
+        Assert.Equal("U5001", Search(link, "+66812345678", resultText).card.uid)
         Dim said As String = Console("", Sub() Assert.Null(Search(link, "NOBODY", resultText)))
         Assert.Equal("ไม่พบข้อมูลสมาชิกที่ค้นหา", resultText)
         said = Console("", Sub() Assert.Null(Search(link, "PC5002", resultText)))
@@ -69,8 +70,9 @@ Public Class LogaTests
         Dim resultText As String = ""
         Dim member As New iNetLoga_MemberInfo_Data
         Dim link = NewLink()
-        Assert.True(link.iNetLoga_AddNewMember("PC7001", "0897000001", "Anan", "Meesuk", New Date(1990, 5, 3), "9 Rama Road", member, resultText))
+        Assert.True(link.iNetLoga_AddNewMember("PC7001", "0897000001", "Anan", "Mee&Suk+1", New Date(1990, 5, 3), "9 Rama Road", member, resultText))
         Assert.Equal("PC7001", member.card.pcard_id)
+        Assert.Equal("Mee&Suk+1", member.user_info.lname)
         Assert.Equal(New Date(1990, 5, 3), New Date(CInt(member.user_info.birthday("year")), CInt(member.user_info.birthday("month")), CInt(member.user_info.birthday("day"))))
         Console("", Sub() Assert.False(link.iNetLoga_AddNewMember("PC7001", "0897000002", "A", "B", Date.MinValue, "", member, resultText)))
         Assert.Equal("สมาชิกนี้มีอยู่แล้ว", resultText)
