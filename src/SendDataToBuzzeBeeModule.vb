@@ -35,7 +35,7 @@ Module SendDataToBuzzeBeeModule
 
         'G# Get Value
         Dim postValue As String
-        Dim url As String = GetAPIFullURL(clsVariable, 1)
+        Dim url As String = GetAPIFullURL(clsVariable, BuzzeBeeTypeClass.APITYPE_TOPUP)
         Dim strAmount As String
         ' Two decimal places and no thousands separator. Under a culture using a point, 5 becomes
         ' 5.00 and 1234.5 becomes 1234.50.
@@ -52,7 +52,7 @@ Module SendDataToBuzzeBeeModule
         buzzeBeeResult = New BuzzeBeeResult_Data
         Dim resultString As String = ""
         resultValue = POSTDataToBuzzeBeeWebServiceAndSaveLogInfo(clsVariable, _
-                                                                 1, _
+                                                                 BuzzeBeeTypeClass.APITYPE_TOPUP, _
                                                                  transID, _
                                                                  transComID, _
                                                                  code, "", _
@@ -131,7 +131,7 @@ Module SendDataToBuzzeBeeModule
         'G# Save Start Wallet Topup To Log File
         Dim headerName As String
 
-        If apiType = 2 Then
+        If apiType = BuzzeBeeTypeClass.APITYPE_PAYMENT Then
             headerName = "BuzzeBee - Payment - Start"
         Else
             headerName = "BuzzeBee - RedeemPoint - Start"
@@ -145,12 +145,12 @@ Module SendDataToBuzzeBeeModule
         Dim postValue As String
         ' The URL is always looked up for type 2, so payment and redemption post to the same
         ' endpoint. The apiType passed in still goes into the log row and chooses the error texts.
-        Dim url As String = GetAPIFullURL(clsVariable, 2)
+        Dim url As String = GetAPIFullURL(clsVariable, BuzzeBeeTypeClass.APITYPE_PAYMENT)
 
         Dim strAmount As String
         ' Any apiType other than 2 is handled as a point redemption. Its amount is sent as "0" and
         ' its log headings say RedeemPoint.
-        If apiType = 2 Then
+        If apiType = BuzzeBeeTypeClass.APITYPE_PAYMENT Then
             strAmount = Format(amount, "##0.00")
         Else
             strAmount = "0"
@@ -164,16 +164,9 @@ Module SendDataToBuzzeBeeModule
                     "&code=" & code
 
         ' Only type 9 carries campaignId.
-        If apiType = 9 Then
+        If apiType = BuzzeBeeTypeClass.APITYPE_REDEEMPOINT Then
             postValue = postValue & "&campaignId=" & redeemCampaignID
         End If
-
-        '//Dev
-        Dim jsonSz As New JavaScriptSerializer
-        Dim dataSelectSend As BuzzeBeeRequestPayment_Data
-
-        dataSelectSend = BuzzeBeeRequestPayment_Data.NewRequestPayment(clsVariable.BuzzeBee_Config.WS_Token, clsVariable.BuzzeBee_Config.BrandID, clsVariable.BuzzeBee_Config.BranchID, clsVariable.BuzzeBee_Config.TerminalID, POSRefTransID, POSRefTransID, code)
-
 
         'G# Send Data to BuzzeBee Web Service
         buzzeBeeResult = New BuzzeBeeResult_Data
@@ -193,7 +186,7 @@ Module SendDataToBuzzeBeeModule
         ' loop. resultText already holds the message built for that exception.
         If resultValue = False Then
             'G# False = API Call Failed
-            If apiType = 2 Then
+            If apiType = BuzzeBeeTypeClass.APITYPE_PAYMENT Then
                 headerName = "BuzzeBee - Payment - Finish"
             Else
                 headerName = "BuzzeBee - RedeemPoint - Finish"
@@ -250,10 +243,10 @@ Module SendDataToBuzzeBeeModule
                     ' or more is kept as it is.
                     Select Case UCase(Trim(buzzeBeeResult.footer_name))
 
-                        Case UCase("AirPay")
+                        Case UCase(BuzzeBeeTypeClass.FOOTERNAME_AIRPAY)
                             QueryTimeLimitSecond = 180
 
-                        Case UCase("TMN AliPay")
+                        Case UCase(BuzzeBeeTypeClass.FOOTERNAME_ALIPAY)
                             'Normal Alipay 60 Second
 
                             QueryTimeLimitSecond = 60
@@ -272,7 +265,7 @@ Module SendDataToBuzzeBeeModule
                     ' server or from the fallback above. AirPay with a server value of 30 waits
                     ' 180 + 60 = 240 seconds, and AirPay with 120 waits 180. Any other footer with
                     ' 10 waits 60, and with 90 waits 90.
-                    Case UCase("AirPay")
+                    Case UCase(BuzzeBeeTypeClass.FOOTERNAME_AIRPAY)
                         QueryTimeLimitSecond = QueryTimeLimitSecond + 60
                 End Select
 
@@ -284,7 +277,7 @@ Module SendDataToBuzzeBeeModule
                 showProgressForm.Refresh()
 
                 'G# Save Start Wallet Topup To Log File
-                If apiType = 2 Then
+                If apiType = BuzzeBeeTypeClass.APITYPE_PAYMENT Then
                     headerName = "BuzzeBee - Payment - Unknown - Start Query"
                 Else
                     headerName = "BuzzeBee - RedeemPoint - Unknown - Start Query"
@@ -348,7 +341,7 @@ Module SendDataToBuzzeBeeModule
                     ' The branch is picked from footer_name of the first payment response, not of
                     ' the query response, so it stays fixed for the whole wait.
                     Select Case UCase(Trim(buzzeBeeResult.footer_name))
-                        Case UCase("TMN AliPay")
+                        Case UCase(BuzzeBeeTypeClass.FOOTERNAME_ALIPAY)
                             '4.2.1.2.2 Alipay (Separate from AirPay Case)
                             '4.2.2 TMN AliPay and not get result or result is unknown (Reverse and Failed)
                             Select Case buzzeBeeQueryResult.ResultStatus
@@ -357,7 +350,7 @@ Module SendDataToBuzzeBeeModule
                                 ' Success payment_status or the deadline, and after the deadline
                                 ' the payment is reversed below.
                                 Case BuzzeBeeResult_Data.BuzzeBeeAPIResultStatus.Failed, BuzzeBeeResult_Data.BuzzeBeeAPIResultStatus.Unknown
-                                    If apiType = 2 Then
+                                    If apiType = BuzzeBeeTypeClass.APITYPE_PAYMENT Then
                                         WriteBuzzeBeeLogFile(clsVariable, "BuzzeBee - Payment - Query (AliPay) - Failed/ Unknown --> Call Query Again", "")
                                     Else
                                         WriteBuzzeBeeLogFile(clsVariable, "BuzzeBee - RedeemPoint - Query (AliPay) - Failed/ Unknown --> Call Query Again", "")
@@ -388,7 +381,7 @@ Module SendDataToBuzzeBeeModule
                                         Case [BuzzeBeeResult_Data].BuzzeBeeAPIResultStatus.Failed
                                             '4.2.1.2.2.1 Failed
                                             resultText = FrontUtil.POSLanguageFunction.GetLanguageText(72, 8, "การจ่ายเงินไม่สำเร็จ กรุณาลองอีกครั้ง")
-                                            If apiType = 2 Then
+                                            If apiType = BuzzeBeeTypeClass.APITYPE_PAYMENT Then
                                                 WriteBuzzeBeeLogFile(clsVariable, "BuzzeBee - Payment - Query (AliPay) - Failed", "")
                                             Else
                                                 WriteBuzzeBeeLogFile(clsVariable, "BuzzeBee - RedeemPoint - Query (AliPay) - Failed", "")
@@ -404,7 +397,7 @@ Module SendDataToBuzzeBeeModule
                                             End If
                                         Case [BuzzeBeeResult_Data].BuzzeBeeAPIResultStatus.Success
                                             '4.2.1.2.1.3 Success
-                                            If apiType = 2 Then
+                                            If apiType = BuzzeBeeTypeClass.APITYPE_PAYMENT Then
                                                 WriteBuzzeBeeLogFile(clsVariable, "BuzzeBee - Payment - Query (AliPay) - Success", "")
                                             Else
                                                 WriteBuzzeBeeLogFile(clsVariable, "BuzzeBee - RedeemPoint - Query (AliPay) - Success", "")
@@ -426,7 +419,7 @@ Module SendDataToBuzzeBeeModule
                                 Case [BuzzeBeeResult_Data].BuzzeBeeAPIResultStatus.Failed
                                     '4.2.1.2.1.1 Failed
                                     resultText = FrontUtil.POSLanguageFunction.GetLanguageText(72, 8, "การจ่ายเงินไม่สำเร็จ กรุณาลองอีกครั้ง")
-                                    If apiType = 2 Then
+                                    If apiType = BuzzeBeeTypeClass.APITYPE_PAYMENT Then
                                         WriteBuzzeBeeLogFile(clsVariable, "BuzzeBee - Payment - Query (AirPay) - Failed", "")
                                     Else
                                         WriteBuzzeBeeLogFile(clsVariable, "BuzzeBee - RedeemPoint - Query (AirPay) - Failed", "")
@@ -455,7 +448,7 @@ Module SendDataToBuzzeBeeModule
                                         Case [BuzzeBeeResult_Data].BuzzeBeeAPIResultStatus.Failed
                                             '4.2.1.2.2.1 Failed
                                             resultText = FrontUtil.POSLanguageFunction.GetLanguageText(72, 8, "การจ่ายเงินไม่สำเร็จ กรุณาลองอีกครั้ง")
-                                            If apiType = 2 Then
+                                            If apiType = BuzzeBeeTypeClass.APITYPE_PAYMENT Then
                                                 WriteBuzzeBeeLogFile(clsVariable, "BuzzeBee - Payment - Query (AirPay) - Failed", "")
                                             Else
                                                 WriteBuzzeBeeLogFile(clsVariable, "BuzzeBee - RedeemPoint - Query (AirPay) - Failed", "")
@@ -471,7 +464,7 @@ Module SendDataToBuzzeBeeModule
                                             End If
                                         Case [BuzzeBeeResult_Data].BuzzeBeeAPIResultStatus.Success
                                             '4.2.1.2.2.3 Success
-                                            If apiType = 2 Then
+                                            If apiType = BuzzeBeeTypeClass.APITYPE_PAYMENT Then
                                                 WriteBuzzeBeeLogFile(clsVariable, "BuzzeBee - Payment - Query (AirPay) - Success", "")
                                             Else
                                                 WriteBuzzeBeeLogFile(clsVariable, "BuzzeBee - RedeemPoint - Query (AirPay) - Success", "")
@@ -504,7 +497,7 @@ Module SendDataToBuzzeBeeModule
                         ' This point is reached only after the deadline passed without a Success
                         ' payment_status. Only "TMN AliPay" is reversed; every other footer just
                         ' reports failure.
-                        Case UCase("TMN AliPay")
+                        Case UCase(BuzzeBeeTypeClass.FOOTERNAME_ALIPAY)
                             'G# 4.3.3 Send Data to Reverse Web Service
                             '// Buzzee Query to report realtime Void to pos
                             buzzeBeeQueryResult = New BuzzeBeeResult_Data
@@ -530,7 +523,7 @@ Module SendDataToBuzzeBeeModule
                                 ' still unpaid. The cashier gets the incomplete-payment text
                                 ' rather than an error code.
                                 Case [BuzzeBeeResult_Data].BuzzeBeeAPIResultStatus.Success
-                                    If apiType = 2 Then
+                                    If apiType = BuzzeBeeTypeClass.APITYPE_PAYMENT Then
                                         WriteBuzzeBeeLogFile(clsVariable, "BuzzeBee - Payment - Reverse - Finish", "")
                                     Else
                                         WriteBuzzeBeeLogFile(clsVariable, "BuzzeBee - RedeemPoint - Reverse - Finish", "")
@@ -540,7 +533,7 @@ Module SendDataToBuzzeBeeModule
                                     Return False
                                 Case Else
                                     '4.3.3.3 Failed
-                                    If apiType = 2 Then
+                                    If apiType = BuzzeBeeTypeClass.APITYPE_PAYMENT Then
                                         WriteBuzzeBeeLogFile(clsVariable, "BuzzeBee - Payment - Reverse - Failed : " & _
                                                              buzzeBeeQueryResult.error_code & " : " & _
                                                              buzzeBeeQueryResult.error_description, "")
@@ -556,7 +549,7 @@ Module SendDataToBuzzeBeeModule
                             End Select
                         Case Else
                             resultText = FrontUtil.POSLanguageFunction.GetLanguageText(72, 8, "การจ่ายเงินไม่สำเร็จ กรุณาลองอีกครั้ง")
-                            If apiType = 2 Then
+                            If apiType = BuzzeBeeTypeClass.APITYPE_PAYMENT Then
                                 WriteBuzzeBeeLogFile(clsVariable, "BuzzeBee - Payment - Query (AirPay) - Failed", "")
                             Else
                                 WriteBuzzeBeeLogFile(clsVariable, "BuzzeBee - RedeemPoint - Query (AirPay) - Failed", "")
@@ -571,7 +564,7 @@ Module SendDataToBuzzeBeeModule
 
 
         'G# 5. Successful Case
-        If apiType = 2 Then
+        If apiType = BuzzeBeeTypeClass.APITYPE_PAYMENT Then
             headerName = "BuzzeBee - Payment - Finish"
         Else
             headerName = "BuzzeBee - RedeemPoint - Finish"
@@ -654,7 +647,7 @@ Module SendDataToBuzzeBeeModule
 
         'G# Get Value
         Dim postValue As String
-        Dim url As String = GetAPIFullURL(clsVariable, 3)
+        Dim url As String = GetAPIFullURL(clsVariable, BuzzeBeeTypeClass.APITYPE_REFUND)
 
         Dim strAmount As String
         strAmount = Format(amount, "##0.00")
@@ -672,7 +665,7 @@ Module SendDataToBuzzeBeeModule
         ' refPOSTransID is passed as the code, so the log row stores the refund's own ID in that
         ' column.
         resultValue = POSTDataToBuzzeBeeWebServiceAndSaveLogInfo(clsVariable, _
-                                                                 3, _
+                                                                 BuzzeBeeTypeClass.APITYPE_REFUND, _
                                                                  transID, _
                                                                  transComID, _
                                                                  refPOSTransID, "", _
@@ -751,7 +744,7 @@ Module SendDataToBuzzeBeeModule
 
         'G# Get Value
         Dim postValue As String
-        Dim url As String = GetAPIFullURL(clsVariable, 4)
+        Dim url As String = GetAPIFullURL(clsVariable, BuzzeBeeTypeClass.APITYPE_EARNPOINT)
 
         Dim strAmount As String
         strAmount = Format(amount, "##0.00")
@@ -766,7 +759,7 @@ Module SendDataToBuzzeBeeModule
         buzzeBeeResult = New BuzzeBeeResult_Data
         Dim resultString As String = ""
         resultValue = POSTDataToBuzzeBeeWebServiceAndSaveLogInfo(clsVariable, _
-                                                                 4, _
+                                                                 BuzzeBeeTypeClass.APITYPE_EARNPOINT, _
                                                                  transID, _
                                                                  transComID, _
                                                                  code, "", _
@@ -842,7 +835,7 @@ Module SendDataToBuzzeBeeModule
 
         'G# Get Value
         Dim postValue As String
-        Dim url As String = GetAPIFullURL(clsVariable, 5)
+        Dim url As String = GetAPIFullURL(clsVariable, BuzzeBeeTypeClass.APITYPE_BURNPOINT)
 
         Dim strAmount As String
         strAmount = Format(amount, "##0.00")
@@ -857,7 +850,7 @@ Module SendDataToBuzzeBeeModule
         buzzeBeeResult = New BuzzeBeeResult_Data
         Dim resultString As String = ""
         resultValue = POSTDataToBuzzeBeeWebServiceAndSaveLogInfo(clsVariable, _
-                                                                 5, _
+                                                                 BuzzeBeeTypeClass.APITYPE_BURNPOINT, _
                                                                  transID, _
                                                                  transComID, _
                                                                  code, "", _
@@ -933,7 +926,7 @@ Module SendDataToBuzzeBeeModule
 
         'G# Get Value
         Dim postValue As String
-        Dim url As String = GetAPIFullURL(clsVariable, 6)
+        Dim url As String = GetAPIFullURL(clsVariable, BuzzeBeeTypeClass.APITYPE_QUERY)
 
         Dim strAmount As String
         strAmount = Format(amount, "##0.00")
@@ -949,7 +942,7 @@ Module SendDataToBuzzeBeeModule
         buzzeBeeResult = New BuzzeBeeResult_Data
         resultText = ""
         resultValue = POSTDataToBuzzeBeeWebServiceAndSaveLogInfo(clsVariable, _
-                                                                 6, _
+                                                                 BuzzeBeeTypeClass.APITYPE_QUERY, _
                                                                  transID, _
                                                                  transComID, _
                                                                  code, "", _
@@ -1006,7 +999,7 @@ Module SendDataToBuzzeBeeModule
         WriteBuzzeBeeLogFile(clsVariable, "BuzzeBee - Reverse - Start", "")
         'G# Get Value
         Dim postValue As String
-        Dim url As String = GetAPIFullURL(clsVariable, 7)
+        Dim url As String = GetAPIFullURL(clsVariable, BuzzeBeeTypeClass.APITYPE_REVERSE)
 
         postValue = "token=" & clsVariable.BuzzeBee_Config.WS_Token & _
                     "&terminalId=" & clsVariable.BuzzeBee_Config.TerminalID & _
@@ -1017,7 +1010,7 @@ Module SendDataToBuzzeBeeModule
         buzzeBeeResult = New BuzzeBeeResult_Data
         Dim resultString As String = ""
         resultValue = POSTDataToBuzzeBeeWebServiceAndSaveLogInfo(clsVariable, _
-                                                                 7, _
+                                                                 BuzzeBeeTypeClass.APITYPE_REVERSE, _
                                                                  transID, _
                                                                  transComID, _
                                                                  code, "", _
@@ -1057,7 +1050,7 @@ Module SendDataToBuzzeBeeModule
         Dim resultString As String
         Dim responseString As String
         Dim postValue As String
-        Dim url As String = GetAPIFullURL(clsVariable, 8)
+        Dim url As String = GetAPIFullURL(clsVariable, BuzzeBeeTypeClass.APITYPE_SETTLEMENT)
 
         postValue = "token=" & clsVariable.BuzzeBee_Config.WS_Token & _
                     "&branchid=" & clsVariable.BuzzeBee_Config.BranchID & _
@@ -1171,17 +1164,17 @@ Module SendDataToBuzzeBeeModule
         ' A non-empty CallAPIURL stored for the type overrides the built-in path, and a missing
         ' row or NULL falls back to it. The value is appended to WS_URL, so it must hold only the
         ' part after the base address.
-        Dim buzzeBuzzeBeeAPIDetail As DataTable
-        buzzeBuzzeBeeAPIDetail = BuzzeBeeMySQL.GetAPIType(clsVariable.POSDBUtil, clsVariable.POSConn, apiType)
+        Dim buzzeBeeAPIDetail As DataTable
+        buzzeBeeAPIDetail = BuzzeBeeMySQL.GetAPIType(clsVariable.POSDBUtil, clsVariable.POSConn, apiType)
         Dim apiAddress As String
 
-        If buzzeBuzzeBeeAPIDetail.Rows.Count = 0 Then
+        If buzzeBeeAPIDetail.Rows.Count = 0 Then
             apiAddress = ""
         Else
-            If IsDBNull(buzzeBuzzeBeeAPIDetail.Rows(0).Item("CallAPIURL")) Then
+            If IsDBNull(buzzeBeeAPIDetail.Rows(0).Item("CallAPIURL")) Then
                 apiAddress = ""
             Else
-                apiAddress = Trim(buzzeBuzzeBeeAPIDetail.Rows(0).Item("CallAPIURL"))
+                apiAddress = Trim(buzzeBeeAPIDetail.Rows(0).Item("CallAPIURL"))
             End If
         End If
 
@@ -1191,21 +1184,21 @@ Module SendDataToBuzzeBeeModule
                 ' A type with no built-in path, such as 9, gives WS_URL alone when the database
                 ' has nothing for it.
                 Select Case apiType
-                    Case 1
+                    Case BuzzeBeeTypeClass.APITYPE_TOPUP
                         apiAddress = "/wallet/topup"
-                    Case 2
+                    Case BuzzeBeeTypeClass.APITYPE_PAYMENT
                         apiAddress = "/wallet/pay"
-                    Case 3
+                    Case BuzzeBeeTypeClass.APITYPE_REFUND
                         apiAddress = "/wallet/refund"
-                    Case 4
+                    Case BuzzeBeeTypeClass.APITYPE_EARNPOINT
                         apiAddress = "/earn/points"
-                    Case 5
+                    Case BuzzeBeeTypeClass.APITYPE_BURNPOINT
                         apiAddress = "/wallet/burn/points"
-                    Case 6
+                    Case BuzzeBeeTypeClass.APITYPE_QUERY
                         apiAddress = "/wallet/query"
-                    Case 7
+                    Case BuzzeBeeTypeClass.APITYPE_REVERSE
                         apiAddress = "/module/alibaba/tmnmerchant/reverse"
-                    Case 8
+                    Case BuzzeBeeTypeClass.APITYPE_SETTLEMENT
                         apiAddress = "/settlement/summary_daily"
                     Case Else
                         apiAddress = ""
@@ -1265,11 +1258,8 @@ Module SendDataToBuzzeBeeModule
         resultString = "POST Value : " & Replace(POSTValueString, clsVariable.BuzzeBee_Config.WS_Token, "********")
         WriteBuzzeBeeLogFile(clsVariable, resultString, "")
 
-        Dim postValue As String = POSTValueString
-
         Try
-            Dim tmp As Integer = apiType
-            responseString = client.UploadString(url, "POST", postValue)
+            responseString = client.UploadString(url, "POST", POSTValueString)
             resultString = "Result : " & responseString
             WriteBuzzeBeeLogFile(clsVariable, resultString, "")
         Catch exWebException As Net.WebException
@@ -1314,7 +1304,7 @@ Module SendDataToBuzzeBeeModule
         ' Nulls were turned into empty strings just above, so the comparisons with "" below hold.
         ' For refunds the outcome is in result, and copying it into status stops any status field
         ' in the reply from taking precedence.
-        If apiType = 3 Then
+        If apiType = BuzzeBeeTypeClass.APITYPE_REFUND Then
             buzzeBeeResult.status = buzzeBeeResult.result
         End If
 
@@ -1342,9 +1332,9 @@ Module SendDataToBuzzeBeeModule
             resultStatus = buzzeBeeResult.result
         Else
             If buzzeBeeResult.success = True Then
-                resultStatus = "Success"
+                resultStatus = BuzzeBeeTypeClass.STATUSTEXT_SUCCESS
             Else
-                resultStatus = "Failed"
+                resultStatus = BuzzeBeeTypeClass.STATUSTEXT_FAILED
             End If
         End If
 
@@ -1365,13 +1355,13 @@ Module SendDataToBuzzeBeeModule
             resultStatusString = ""
         End If
         Select Case UCase(resultStatusString)
-            Case UCase("Success")
+            Case UCase(BuzzeBeeTypeClass.STATUSTEXT_SUCCESS)
                 Return BuzzeBeeResult_Data.BuzzeBeeAPIResultStatus.Success
-            Case UCase("Failed"), UCase("Fail")
+            Case UCase(BuzzeBeeTypeClass.STATUSTEXT_FAILED), UCase(BuzzeBeeTypeClass.STATUSTEXT_FAIL)
                 Return BuzzeBeeResult_Data.BuzzeBeeAPIResultStatus.Failed
-            Case UCase("Cancel")
+            Case UCase(BuzzeBeeTypeClass.STATUSTEXT_CANCEL)
                 Return BuzzeBeeResult_Data.BuzzeBeeAPIResultStatus.Failed
-            Case UCase("Unknown")
+            Case UCase(BuzzeBeeTypeClass.STATUSTEXT_UNKNOWN)
                 Return BuzzeBeeResult_Data.BuzzeBeeAPIResultStatus.Unknown
             Case Else
                 'G# Default (No Status) Return Unknown
@@ -1412,7 +1402,7 @@ Module SendDataToBuzzeBeeModule
                     Select Case apiType
                         ' For payments, 404 and 500 give the invalid-code text without the code
                         ' appended. 409 and every other code get a text with the code.
-                        Case 2
+                        Case BuzzeBeeTypeClass.APITYPE_PAYMENT
                             Select Case errorCodeString
                                 Case "409"
                                     GetErrorMessageFromWebException = FrontUtil.POSLanguageFunction.GetLanguageText(72, 24, "ตัดเงินไม่สำเร็จ (เงินไม่พอ/ลูกค้าไม่ยืนยันภายในเวลาที่กำหนด)") & _
@@ -1425,7 +1415,7 @@ Module SendDataToBuzzeBeeModule
                             End Select
                         ' For redemption, 409 gives the already-used text and every other code the
                         ' invalid-code text.
-                        Case 9
+                        Case BuzzeBeeTypeClass.APITYPE_REDEEMPOINT
                             Select Case errorCodeString
                                 Case "409"
                                     GetErrorMessageFromWebException = FrontUtil.POSLanguageFunction.GetLanguageText(72, 23, "รหัสถูกใช้ไปแล้ว กรุณาตรวจสอบอีกครั้ง") & _
@@ -1439,7 +1429,7 @@ Module SendDataToBuzzeBeeModule
                             End Select
                         ' For reversal, 404, 409 and 500 share one text. Any other code shows the
                         ' raw number and the server's description.
-                        Case 7
+                        Case BuzzeBeeTypeClass.APITYPE_REVERSE
                             Select Case errorCodeString
                                 Case "404", "500"
                                     GetErrorMessageFromWebException = FrontUtil.POSLanguageFunction.GetLanguageText(72, 24, "ตัดเงินไม่สำเร็จ (เงินไม่พอ/ลูกค้าไม่ยืนยันภายในเวลาที่กำหนด)") & _
@@ -1452,7 +1442,7 @@ Module SendDataToBuzzeBeeModule
                                                         " : " & CType(wEx.Response, Net.HttpWebResponse).StatusDescription
                             End Select
                         ' Every refund failure gets one text with the code appended.
-                        Case 3
+                        Case BuzzeBeeTypeClass.APITYPE_REFUND
                             GetErrorMessageFromWebException = FrontUtil.POSLanguageFunction.GetLanguageText(72, 14, "ไม่สามารถยกเลิกการจ่ายเงินได้ กรุณาต่อทาง BuzzeBee") & _
                                                         " (Code : " & errorCodeString & ") "
                         ' Top-up, earn, burn, query and any other type show the raw status code

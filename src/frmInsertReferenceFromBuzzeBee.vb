@@ -54,7 +54,7 @@ Friend Class frmInsertReferenceFromBuzzeBee
         Me.Text = GetLanguageText(72, 20, "Redeem Point")
     End Sub
 
-    Private Sub cmdSubmitPayment_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSubmit.Click
+    Private Sub cmdSubmit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSubmit.Click
         SubmitBuzzeBeeRedeemPoint()
     End Sub
 
@@ -99,8 +99,8 @@ Friend Class frmInsertReferenceFromBuzzeBee
 
         Dim readCode As String = Trim(txtReadCode.Text)
         Dim POSRedeemCode As String = BuzzeBeeMySQL.GetPromotionCode(clsVariable.POSDBUtil, clsVariable.POSConn, _priceGroupID)
-        Dim buzzerBeeResult As New BuzzeBeeResult_Data()
-        Dim buzzerBeeResultError As String = ""
+        Dim buzzeBeeResult As New BuzzeBeeResult_Data()
+        Dim buzzeBeeResultError As String = ""
 
         ' An empty code means no promotion code is set for this price group, so the service is
         ' never called.
@@ -112,12 +112,12 @@ Friend Class frmInsertReferenceFromBuzzeBee
             Dim trackingID As String = ""
             ' On failure the error is logged with TransactionID and ComputerID, then shown, and
             ' the dialog stays open for another scan.
-            If SendDataToBuzzeBeeModule.WalletPaymentOrRedeemPoint(clsVariable, 9, _transDetail.TransactionID, _transDetail.ComputerID, POSRedeemCode, readCode, 0D, True, trackingID, buzzerBeeResult, buzzerBeeResultError) = False Then
+            If SendDataToBuzzeBeeModule.WalletPaymentOrRedeemPoint(clsVariable, BuzzeBeeTypeClass.APITYPE_REDEEMPOINT, _transDetail.TransactionID, _transDetail.ComputerID, POSRedeemCode, readCode, 0D, True, trackingID, buzzeBeeResult, buzzeBeeResultError) = False Then
 
-                Dim errorStr As String = "RedeemPoint To BuzzeBee error : TransactionID = " & _transDetail.TransactionID & ", ComputerID = " & _transDetail.ComputerID & " : " & buzzerBeeResultError
+                Dim errorStr As String = "RedeemPoint To BuzzeBee error : TransactionID = " & _transDetail.TransactionID & ", ComputerID = " & _transDetail.ComputerID & " : " & buzzeBeeResultError
                 InsertErrorDetail(clsVariable.POSDBUtil, clsVariable.POSConn, errorStr)
 
-                MessageDialog(buzzerBeeResultError, GetLanguageText(10, 6, "ไม่สามารถดำเนินการต่อได้"), MessageBoxIcon.Warning)
+                MessageDialog(buzzeBeeResultError, GetLanguageText(10, 6, "ไม่สามารถดำเนินการต่อได้"), MessageBoxIcon.Warning)
                 txtReadCode.Select()
 
             Else

@@ -180,14 +180,14 @@ Friend Class frmPayByBuzzeBeePayment
         Dim isReturnSuccess As Boolean = False
         Dim ErrMessage As String
 
-        Dim strBuzzeBeeErr As String = ""
+        Dim refPOSTransID As String = ""
 
         Dim strErr As String
 
         ErrMessage = ""
 
         ' The charge is sent only after all local checks pass.
-        isReturnSuccess = SendDataToBuzzeBeeModule.WalletPaymentOrRedeemPoint(clsVariable, 2, _transDetail.TransactionID, _transDetail.ComputerID, "", readCode, payAmount, True, strBuzzeBeeErr, data, ErrMessage)
+        isReturnSuccess = SendDataToBuzzeBeeModule.WalletPaymentOrRedeemPoint(clsVariable, BuzzeBeeTypeClass.APITYPE_PAYMENT, _transDetail.TransactionID, _transDetail.ComputerID, "", readCode, payAmount, True, refPOSTransID, data, ErrMessage)
 
         ' On failure the error is logged with TransactionID and ComputerID, and the form stays
         ' open so the cashier can rescan and retry.

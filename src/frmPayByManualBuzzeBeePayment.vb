@@ -207,8 +207,8 @@ Friend Class frmPayByManualBuzzeBeePayment
     ''' Runs for one minute and writes a log line each pass, aiming at one pass every five seconds.
     ''' </summary>
     Private Sub TestForWriteLogEvery5Sec()
-        Dim xStartTime As DateTime = Now.AddMinutes(1)
-        While Now < xStartTime
+        Dim xStopTime As DateTime = Now.AddMinutes(1)
+        While Now < xStopTime
             Dim xNextTime As DateTime = Now.AddSeconds(5)
 
             SendDataToBuzzeBeeModule.WriteBuzzeBeeLogFile(clsVariable, "NextLoop = " & Format(xNextTime, "HH:mm:ss"), "")
