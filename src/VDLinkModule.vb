@@ -37,7 +37,7 @@ Module VDLinkModule
 
         ' Uses the library object that the calling operation has just put into the config.
         vdResultCode = clsVariable.ValueDesign_Config.VDPOS.ValueConnect(DLLConnect)
-        If vdResultCode = 0 Then
+        If vdResultCode = ValueDesignTypeClass.RESULT_SUCCESS Then
             'Connect ผ่าน
             strLog = "ValueDesign - Connect - Success."
             Call WriteValueDesignLogFile(clsVariable, strLog)
@@ -197,7 +197,7 @@ Module VDLinkModule
         ' prefer the center's message, and -3 is reported as a timeout. Any other value, positive
         ' ones included, passes with empty text.
         Select Case returnResult
-            Case 0
+            Case ValueDesignTypeClass.RESULT_SUCCESS
                 ' On the send step callers pass empty center code and message, so only the
                 ' library's own message decides the outcome there.
                 If errorMessage <> "" Or fromCenterErrorMessage <> "" Then
@@ -220,7 +220,7 @@ Module VDLinkModule
                     Return True
                 End If
 
-            Case -2, -1
+            Case ValueDesignTypeClass.RESULT_PARAMETER_ERROR, ValueDesignTypeClass.RESULT_ERROR
                 If fromCenterErrorMessage <> "" Then
                     returnErrorText = fromCenterErrorMessage & " (" & fromCenterErrorCode & ")"
                 Else
@@ -229,7 +229,7 @@ Module VDLinkModule
 
                 Return False
 
-            Case -3
+            Case ValueDesignTypeClass.RESULT_TIMEOUT
                 returnErrorText = "Time Out " & errorCode & " " & errorMessage
                 Return False
 
@@ -249,29 +249,29 @@ Module VDLinkModule
         ' operations, and anything else falls through to the database lookup after End Select and
         ' fails.
         Select Case vResult.resultCode
-            Case 200, 201
+            Case ValueDesignTypeClass.API_RESULTCODE_SUCCESS, ValueDesignTypeClass.API_RESULTCODE_NORMAL
                 returnErrorText = ""
                 Return True
 
             ' 504 passes only for the balance check (functionType 1). For any other operation it
             ' falls through and fails.
-            Case 504
-                If functionType = 1 Then
+            Case ValueDesignTypeClass.API_RESULTCODE_CARD_UNUSE
+                If functionType = ValueDesignTypeClass.FUNCTIONTYPE_CHECKBALANCE Then
                     'ถ้าเป็น API checkBalance แล้วเจอ Error นี้ จะให้ผ่านเลย
                     returnErrorText = ""
                     Return True
                 End If
 
-            Case 501
+            Case ValueDesignTypeClass.API_RESULTCODE_CARD_NOTEXIST
                 returnErrorText = GetLanguageText(73, 27, "ไม่พบบัตรหมายเลขนี้")
                 Return False
 
             ' 508 and 511 pass only for the two cancels (4 = cancel top-up, 5 = cancel use). The
             ' caller then writes its log rows and marks the original deal voided, just as for a
             ' normal success.
-            Case 508, 511
+            Case ValueDesignTypeClass.API_RESULTCODE_ALREADYCANCEL, ValueDesignTypeClass.API_RESULTCODE_NODEALNOTOCANCEL
                 Select Case functionType
-                    Case 4, 5 'ถ้า CancelTopup หรือ CancelUse
+                    Case ValueDesignTypeClass.FUNCTIONTYPE_CANCELTOPUP, ValueDesignTypeClass.FUNCTIONTYPE_CANCELUSE 'ถ้า CancelTopup หรือ CancelUse
                         'สำหรับ Case นี้ ให้ผ่านได้เลย
                         returnErrorText = ""
                         Return True
@@ -321,7 +321,7 @@ Module VDLinkModule
         If ConnectToValueDesign(clsVariable, resultText) = False Then Return False
 
         vdRequest.vRemReqTsmp = CreateRequestTimeStamp(clsVariable)
-        vdRequest.vRemReqVer = "020000"
+        vdRequest.vRemReqVer = ValueDesignTypeClass.VERSION
         strTemp = "0"
         ' The retry counter is always 0000; this module sends each request only once.
         vdRequest.vRemReqRtry = strTemp.PadLeft(4, "0"c)
@@ -334,7 +334,7 @@ Module VDLinkModule
         ' Fixed-width fields: terminal id padded with spaces to 13, operator id and card number to
         ' 16, and the spare field to 32 spaces. Longer values pass through uncut.
         vdRequest.vRemReqTid = strTemp.PadRight(13, " "c)
-        strTemp = "0"
+        strTemp = ValueDesignTypeClass.OPERATORID
         vdRequest.vRemReqOpid = strTemp.PadRight(16, " "c)
         vdRequest.vRemReqPrm = "0048"
         strTemp = cardNo
@@ -353,7 +353,7 @@ Module VDLinkModule
         vdResultCode = clsVariable.ValueDesign_Config.VDPOS.ValueRemainSend(vdRequest)
         ' Send reports failure through the request's own ErrCD and ErrMsg, which were cleared
         ' above. The center fields are passed empty at this step.
-        If RetrieveErrorMessageFromValueDesign(vdResultCode, 1, "", "", vdRequest.vRemReqErrCD, vdRequest.vRemReqErrMsg, resultText) = False Then
+        If RetrieveErrorMessageFromValueDesign(vdResultCode, ValueDesignTypeClass.FUNCTIONTYPE_CHECKBALANCE, "", "", vdRequest.vRemReqErrCD, vdRequest.vRemReqErrMsg, resultText) = False Then
             strLog = "ValueDesign - CheckBalance - Request Failed : Result = " & vdResultCode & ", ErrorCode = " & vdRequest.vRemReqErrCD & _
                      ", ErrorMessage = " & vdRequest.vRemReqErrMsg
             Call WriteValueDesignLogFile(clsVariable, strLog)
@@ -366,7 +366,7 @@ Module VDLinkModule
         ' The response starts with every string field empty, so fields the library leaves unset
         ' read as empty in the checks and logs below.
         vdResultCode = clsVariable.ValueDesign_Config.VDPOS.ValueRemainRecv(vdResponse)
-        If RetrieveErrorMessageFromValueDesign(vdResultCode, 1, vdResponse.vRemResEcd, vdResponse.vRemResEmsg, vdResponse.vRemResErrCD, vdResponse.vRemResErrMsg, resultText) = False Then
+        If RetrieveErrorMessageFromValueDesign(vdResultCode, ValueDesignTypeClass.FUNCTIONTYPE_CHECKBALANCE, vdResponse.vRemResEcd, vdResponse.vRemResEmsg, vdResponse.vRemResErrCD, vdResponse.vRemResErrMsg, resultText) = False Then
             strLog = "ValueDesign - CheckBalance - Response Failed : Result = " & vdResultCode & ", ErrorCode (Center) = " & vdResponse.vRemResEcd & _
                      ", ErrorMessage(Center) = " & vdResponse.vRemResEmsg & ", ErrorCode = " & vdResponse.vRemResErrCD & _
                      ", ErrorMessage = " & vdResponse.vRemResErrMsg
@@ -394,7 +394,7 @@ Module VDLinkModule
         ' use, the same codes the error mappers receive. A balance check belongs to no sale, so
         ' the transaction, computer-transaction and order ids are 0.
         ValueDesignSQL.InsertValueDesignLogInfo(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSShopID, FormatDateForMySQL(clsUtilData.POSCurrentDate), _
-                            CStr(clsUtilData.POSComputerID), 0, 0, 0, 1, clsVariable.ValueDesign_Config.TerminalID, _
+                            CStr(clsUtilData.POSComputerID), 0, 0, 0, ValueDesignTypeClass.FUNCTIONTYPE_CHECKBALANCE, clsVariable.ValueDesign_Config.TerminalID, _
                             vdResponse.vRemResId, "", vdResponse.vRemResTrn, "", "", vdResponse.vRemResCardid, _
                             cashCardInfo.Amount, cashCardInfo.BonusAmount, cashCardInfo.PointAmount, cashCardInfo.TotalBalance, _
                             cashCardInfo.BasicBalance, cashCardInfo.BonusBalance, cashCardInfo.CouponBalance, cashCardInfo.PointBalance, _
@@ -435,7 +435,7 @@ Module VDLinkModule
         ' The API path has no connect or disconnect step; each operation is one SOAP call.
         vResult = APIClass.getBalance(clsVariable.ValueDesign_Config.API_AccessKey, clsVariable.ValueDesign_Config.TerminalID, cardNo, _
                                       clsVariable.ValueDesign_Config.API_PINCode, clsVariable.ValueDesign_Config.API_Version)
-        If API_RetrieveErrorMessageFromValueDesign(clsVariable, 1, vResult, resultText) = False Then
+        If API_RetrieveErrorMessageFromValueDesign(clsVariable, ValueDesignTypeClass.FUNCTIONTYPE_CHECKBALANCE, vResult, resultText) = False Then
             strLog = "ValueDesign - API - CheckBalance - Failed : ResultCode = " & vResult.resultCode & ", ErrorMessage = " & vResult.errorMessage
             Call WriteValueDesignLogFile(clsVariable, strLog)
             retValue = False
@@ -454,7 +454,7 @@ Module VDLinkModule
             ' Unlike the DLL path, the request id column is blank here. The service's result code
             ' goes into the error-code column and the center columns stay empty.
             ValueDesignSQL.InsertValueDesignLogInfo(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSShopID, FormatDateForMySQL(clsUtilData.POSCurrentDate), _
-                                CStr(clsUtilData.POSComputerID), 0, 0, 0, 1, clsVariable.ValueDesign_Config.TerminalID, _
+                                CStr(clsUtilData.POSComputerID), 0, 0, 0, ValueDesignTypeClass.FUNCTIONTYPE_CHECKBALANCE, clsVariable.ValueDesign_Config.TerminalID, _
                                 "", vResult.receiptNo, vResult.dealNo, "", "", cardNo, _
                                 cashCardInfo.Amount, cashCardInfo.BonusAmount, cashCardInfo.PointAmount, cashCardInfo.TotalBalance, _
                                 cashCardInfo.BasicBalance, cashCardInfo.BonusBalance, cashCardInfo.CouponBalance, cashCardInfo.PointBalance, _
@@ -502,14 +502,14 @@ Module VDLinkModule
         If ConnectToValueDesign(clsVariable, resultText) = False Then Return False
 
         vdRequest.vDepReqTsmp = CreateRequestTimeStamp(clsVariable)
-        vdRequest.vDepReqVer = "020000"
+        vdRequest.vDepReqVer = ValueDesignTypeClass.VERSION
         strTemp = "0"
         vdRequest.vDepReqRtry = strTemp.PadLeft(4, "0"c)
         vdRequest.vDepReqId = CreateValueDesignRequestID(clsVariable)
         vdRequest.vDepReqClas = "4002"
         strTemp = clsVariable.ValueDesign_Config.TerminalID
         vdRequest.vDepReqTid = strTemp.PadRight(13, " "c)
-        strTemp = "0"
+        strTemp = ValueDesignTypeClass.OPERATORID
         vdRequest.vDepReqOpid = strTemp.PadRight(16, " "c)
         vdRequest.vDepReqPrm = "0091"
         strTemp = cardNo
@@ -535,7 +535,7 @@ Module VDLinkModule
 
         'Send Request
         vdResultCode = clsVariable.ValueDesign_Config.VDPOS.ValueDepositSend(vdRequest)
-        If RetrieveErrorMessageFromValueDesign(vdResultCode, 2, "", "", vdRequest.vDepReqErrCD, vdRequest.vDepReqErrMsg, resultText) = False Then
+        If RetrieveErrorMessageFromValueDesign(vdResultCode, ValueDesignTypeClass.FUNCTIONTYPE_TOPUP, "", "", vdRequest.vDepReqErrCD, vdRequest.vDepReqErrMsg, resultText) = False Then
             strLog = "ValueDesign - Topup - Request Failed : Result = " & vdResultCode & ", ErrorCode = " & vdRequest.vDepReqErrCD & _
                      ", ErrorMessage = " & vdRequest.vDepReqErrMsg
             Call WriteValueDesignLogFile(clsVariable, strLog)
@@ -546,7 +546,7 @@ Module VDLinkModule
         'Receive Response
         vdResponse = Init_DepositResponse()
         vdResultCode = clsVariable.ValueDesign_Config.VDPOS.ValueDepositRecv(vdResponse)
-        If RetrieveErrorMessageFromValueDesign(vdResultCode, 2, vdResponse.vDepResEcd, vdResponse.vDepResEmsg, vdResponse.vDepResErrCD, vdResponse.vDepResErrMsg, resultText) = False Then
+        If RetrieveErrorMessageFromValueDesign(vdResultCode, ValueDesignTypeClass.FUNCTIONTYPE_TOPUP, vdResponse.vDepResEcd, vdResponse.vDepResEmsg, vdResponse.vDepResErrCD, vdResponse.vDepResErrMsg, resultText) = False Then
             strLog = "ValueDesign - Topup - Response Failed : Result = " & vdResultCode & ", ErrorCode (Center) = " & vdResponse.vDepResEcd & _
                      ", ErrorMessage(Center) = " & vdResponse.vDepResEmsg & ", ErrorCode = " & vdResponse.vDepResErrCD & _
                      ", ErrorMessage = " & vdResponse.vDepResErrMsg
@@ -573,7 +573,7 @@ Module VDLinkModule
         ' Written as a type 2 entry with its order detail. A later cancel marks entries of this
         ' type voided, using the POS and transaction numbers stored here.
         ValueDesignSQL.InsertValueDesignLogInfo(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSShopID, FormatDateForMySQL(clsUtilData.POSCurrentDate), _
-                            CStr(clsUtilData.POSComputerID), transID, transComID, orderDetailID, 2, clsVariable.ValueDesign_Config.TerminalID, _
+                            CStr(clsUtilData.POSComputerID), transID, transComID, orderDetailID, ValueDesignTypeClass.FUNCTIONTYPE_TOPUP, clsVariable.ValueDesign_Config.TerminalID, _
                             vdResponse.vDepResId, vdResponse.vDepResPos, vdResponse.vDepResTrn, "", "", vdResponse.vDepResCardid, _
                             cashCardInfo.Amount, cashCardInfo.BonusAmount, cashCardInfo.PointAmount, cashCardInfo.TotalBalance, _
                             cashCardInfo.BasicBalance, cashCardInfo.BonusBalance, cashCardInfo.CouponBalance, cashCardInfo.PointBalance, _
@@ -625,7 +625,7 @@ Module VDLinkModule
         ' The fixed "A" argument is sent with depositCancel as well; withdraw and withdrawCancel
         ' take no such argument.
         vResult = APIClass.deposit(clsVariable.ValueDesign_Config.API_AccessKey, vDealInfo, intAmount, "A")
-        If API_RetrieveErrorMessageFromValueDesign(clsVariable, 2, vResult, resultText) = False Then
+        If API_RetrieveErrorMessageFromValueDesign(clsVariable, ValueDesignTypeClass.FUNCTIONTYPE_TOPUP, vResult, resultText) = False Then
             strLog = "ValueDesign - Topup - Failed : ResultCode = " & vResult.resultCode & ", ErrorMessage = " & vResult.errorMessage
             Call WriteValueDesignLogFile(clsVariable, strLog)
             retValue = False
@@ -648,7 +648,7 @@ Module VDLinkModule
 
             strUpdateDate = FormatDateTimeForMySQL(GetServerCurrentDateTime(clsVariable.POSDBUtil, clsVariable.POSConn))
             ValueDesignSQL.InsertValueDesignLogInfo(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSShopID, FormatDateForMySQL(clsUtilData.POSCurrentDate), _
-                                CStr(clsUtilData.POSComputerID), transID, transComID, orderDetailID, 2, clsVariable.ValueDesign_Config.TerminalID, _
+                                CStr(clsUtilData.POSComputerID), transID, transComID, orderDetailID, ValueDesignTypeClass.FUNCTIONTYPE_TOPUP, clsVariable.ValueDesign_Config.TerminalID, _
                                 vDealInfo.reqId, vResult.receiptNo, vResult.dealNo, "", "", cardNo, _
                                 cashCardInfo.Amount, cashCardInfo.BonusAmount, cashCardInfo.PointAmount, cashCardInfo.TotalBalance, _
                                 cashCardInfo.BasicBalance, cashCardInfo.BonusBalance, cashCardInfo.CouponBalance, cashCardInfo.PointBalance, _
@@ -697,14 +697,14 @@ Module VDLinkModule
         If ConnectToValueDesign(clsVariable, resultText) = False Then Return False
 
         vdRequest.vUseReqTsmp = CreateRequestTimeStamp(clsVariable)
-        vdRequest.vUseReqVer = "020000"
+        vdRequest.vUseReqVer = ValueDesignTypeClass.VERSION
         strTemp = "0"
         vdRequest.vUseReqRtry = strTemp.PadLeft(4, "0"c)
         vdRequest.vUseReqId = CreateValueDesignRequestID(clsVariable)
         vdRequest.vUseReqClas = "4003"
         strTemp = clsVariable.ValueDesign_Config.TerminalID
         vdRequest.vUseReqTid = strTemp.PadRight(13, " "c)
-        strTemp = "0"
+        strTemp = ValueDesignTypeClass.OPERATORID
         vdRequest.vUseReqOpid = strTemp.PadRight(16, " "c)
         vdRequest.vUseReqPrm = "0084"
         strTemp = cardNo
@@ -728,7 +728,7 @@ Module VDLinkModule
 
         'Send Request
         vdResultCode = clsVariable.ValueDesign_Config.VDPOS.ValueUseSend(vdRequest)
-        If RetrieveErrorMessageFromValueDesign(vdResultCode, 3, "", "", vdRequest.vUseReqErrCD, vdRequest.vUseReqErrMsg, resultText) = False Then
+        If RetrieveErrorMessageFromValueDesign(vdResultCode, ValueDesignTypeClass.FUNCTIONTYPE_USE, "", "", vdRequest.vUseReqErrCD, vdRequest.vUseReqErrMsg, resultText) = False Then
             strLog = "ValueDesign - Use - Request Failed : Result = " & vdResultCode & ", ErrorCode = " & vdRequest.vUseReqErrCD & _
                      ", ErrorMessage = " & vdRequest.vUseReqErrMsg
             Call WriteValueDesignLogFile(clsVariable, strLog)
@@ -739,7 +739,7 @@ Module VDLinkModule
         'Receive Response
         vdResponse = Init_UseRespose()
         vdResultCode = clsVariable.ValueDesign_Config.VDPOS.ValueUseRecv(vdResponse)
-        If RetrieveErrorMessageFromValueDesign(vdResultCode, 3, vdResponse.vUseResEcd, vdResponse.vUseResEmsg, vdResponse.vUseResErrCD, vdResponse.vUseResErrMsg, resultText) = False Then
+        If RetrieveErrorMessageFromValueDesign(vdResultCode, ValueDesignTypeClass.FUNCTIONTYPE_USE, vdResponse.vUseResEcd, vdResponse.vUseResEmsg, vdResponse.vUseResErrCD, vdResponse.vUseResErrMsg, resultText) = False Then
             strLog = "ValueDesign - Use - Response Failed : Result = " & vdResultCode & ", ErrorCode (Center) = " & vdResponse.vUseResEcd & _
                      ", ErrorMessage(Center) = " & vdResponse.vUseResEmsg & ", ErrorCode = " & vdResponse.vUseResErrCD & _
                      ", ErrorMessage = " & vdResponse.vUseResErrMsg
@@ -765,7 +765,7 @@ Module VDLinkModule
         strUpdateDate = FormatDateTimeForMySQL(GetServerCurrentDateTime(clsVariable.POSDBUtil, clsVariable.POSConn))
         ' Payments carry no order detail, so 0 goes in that column.
         ValueDesignSQL.InsertValueDesignLogInfo(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSShopID, FormatDateForMySQL(clsUtilData.POSCurrentDate), _
-                            CStr(clsUtilData.POSComputerID), transID, transComID, 0, 3, clsVariable.ValueDesign_Config.TerminalID, _
+                            CStr(clsUtilData.POSComputerID), transID, transComID, 0, ValueDesignTypeClass.FUNCTIONTYPE_USE, clsVariable.ValueDesign_Config.TerminalID, _
                             vdResponse.vUseResId, vdResponse.vUseResPos, vdResponse.vUseResTrn, "", "", vdResponse.vUseResCardid, _
                             cashCardInfo.Amount, cashCardInfo.BonusAmount, cashCardInfo.PointAmount, cashCardInfo.TotalBalance, _
                             cashCardInfo.BasicBalance, cashCardInfo.BonusBalance, cashCardInfo.CouponBalance, cashCardInfo.PointBalance, _
@@ -812,7 +812,7 @@ Module VDLinkModule
 
         ' The original deal for a later cancel is the dealNo stored from this result.
         vResult = APIClass.withdraw(clsVariable.ValueDesign_Config.API_AccessKey, vDealInfo, intAmount)
-        If API_RetrieveErrorMessageFromValueDesign(clsVariable, 3, vResult, resultText) = False Then
+        If API_RetrieveErrorMessageFromValueDesign(clsVariable, ValueDesignTypeClass.FUNCTIONTYPE_USE, vResult, resultText) = False Then
             strLog = "ValueDesign - Use - Failed : ResultCode = " & vResult.resultCode & ", ErrorMessage = " & vResult.errorMessage
             Call WriteValueDesignLogFile(clsVariable, strLog)
             retValue = False
@@ -834,7 +834,7 @@ Module VDLinkModule
 
             strUpdateDate = FormatDateTimeForMySQL(GetServerCurrentDateTime(clsVariable.POSDBUtil, clsVariable.POSConn))
             ValueDesignSQL.InsertValueDesignLogInfo(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSShopID, FormatDateForMySQL(clsUtilData.POSCurrentDate), _
-                                CStr(clsUtilData.POSComputerID), transID, transComID, 0, 3, clsVariable.ValueDesign_Config.TerminalID, _
+                                CStr(clsUtilData.POSComputerID), transID, transComID, 0, ValueDesignTypeClass.FUNCTIONTYPE_USE, clsVariable.ValueDesign_Config.TerminalID, _
                                 vDealInfo.reqId, vResult.receiptNo, vResult.dealNo, "", "", cardNo, _
                                 cashCardInfo.Amount, cashCardInfo.BonusAmount, cashCardInfo.PointAmount, cashCardInfo.TotalBalance, _
                                 cashCardInfo.BasicBalance, cashCardInfo.BonusBalance, cashCardInfo.CouponBalance, cashCardInfo.PointBalance, _
@@ -884,14 +884,14 @@ Module VDLinkModule
         If ConnectToValueDesign(clsVariable, resultText) = False Then Return False
 
         vdRequest.vCanDepReqTsmp = CreateRequestTimeStamp(clsVariable)
-        vdRequest.vCanDepReqVer = "020000"
+        vdRequest.vCanDepReqVer = ValueDesignTypeClass.VERSION
         strTemp = "0"
         vdRequest.vCanDepReqRtry = strTemp.PadLeft(4, "0"c)
         vdRequest.vCanDepReqId = CreateValueDesignRequestID(clsVariable)
         vdRequest.vCanDepReqClas = "4005"
         strTemp = clsVariable.ValueDesign_Config.TerminalID
         vdRequest.vCanDepReqTid = strTemp.PadRight(13, " "c)
-        strTemp = "0"
+        strTemp = ValueDesignTypeClass.OPERATORID
         vdRequest.vCanDepReqOpid = strTemp.PadRight(16, " "c)
         vdRequest.vCanDepReqPrm = "0095"
         strTemp = cardNo
@@ -916,7 +916,7 @@ Module VDLinkModule
 
         'Send Request
         vdResultCode = clsVariable.ValueDesign_Config.VDPOS.ValueCancelDepositSend(vdRequest)
-        If RetrieveErrorMessageFromValueDesign(vdResultCode, 4, "", "", vdRequest.vCanDepReqErrCD, vdRequest.vCanDepReqErrMsg, resultText) = False Then
+        If RetrieveErrorMessageFromValueDesign(vdResultCode, ValueDesignTypeClass.FUNCTIONTYPE_CANCELTOPUP, "", "", vdRequest.vCanDepReqErrCD, vdRequest.vCanDepReqErrMsg, resultText) = False Then
             strLog = "ValueDesign - Cancel Topup - Request Failed : Result = " & vdResultCode & ", ErrorCode = " & vdRequest.vCanDepReqErrCD & _
                      ", ErrorMessage = " & vdRequest.vCanDepReqErrMsg
             Call WriteValueDesignLogFile(clsVariable, strLog)
@@ -927,7 +927,7 @@ Module VDLinkModule
         'Receive Response
         vdResponse = Init_CancelDepositResponse()
         vdResultCode = clsVariable.ValueDesign_Config.VDPOS.ValueCancelDepositRecv(vdResponse)
-        If RetrieveErrorMessageFromValueDesign(vdResultCode, 4, vdResponse.vCanDepResEcd, vdResponse.vCanDepResEmsg, vdResponse.vCanDepResErrCD, vdResponse.vCanDepResErrMsg, resultText) = False Then
+        If RetrieveErrorMessageFromValueDesign(vdResultCode, ValueDesignTypeClass.FUNCTIONTYPE_CANCELTOPUP, vdResponse.vCanDepResEcd, vdResponse.vCanDepResEmsg, vdResponse.vCanDepResErrCD, vdResponse.vCanDepResErrMsg, resultText) = False Then
             strLog = "ValueDesign - Cancel Topup - Response Failed : Result = " & vdResultCode & ", ErrorCode (Center) = " & vdResponse.vCanDepResEcd & _
                      ", ErrorMessage(Center) = " & vdResponse.vCanDepResEmsg & ", ErrorCode = " & vdResponse.vCanDepResErrCD & _
                      ", ErrorMessage = " & vdResponse.vCanDepResErrMsg
@@ -952,7 +952,7 @@ Module VDLinkModule
 
         strUpdateDate = FormatDateTimeForMySQL(GetServerCurrentDateTime(clsVariable.POSDBUtil, clsVariable.POSConn))
         ValueDesignSQL.InsertValueDesignLogInfo(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSShopID, FormatDateForMySQL(clsUtilData.POSCurrentDate), _
-                            CStr(clsUtilData.POSComputerID), transID, transComID, orderDetailID, 4, clsVariable.ValueDesign_Config.TerminalID, _
+                            CStr(clsUtilData.POSComputerID), transID, transComID, orderDetailID, ValueDesignTypeClass.FUNCTIONTYPE_CANCELTOPUP, clsVariable.ValueDesign_Config.TerminalID, _
                             vdResponse.vCanDepResId, vdResponse.vCanDepResPos, vdResponse.vCanDepResTrn, vdCancelPOSNo, vdCancelTransNo, vdResponse.vCanDepResCardid, _
                             cashCardInfo.Amount, cashCardInfo.BonusAmount, cashCardInfo.PointAmount, cashCardInfo.TotalBalance, _
                             cashCardInfo.BasicBalance, cashCardInfo.BonusBalance, cashCardInfo.CouponBalance, cashCardInfo.PointBalance, _
@@ -961,7 +961,7 @@ Module VDLinkModule
                             clsUtilData.POSStaffData.iStaffID, strUpdateDate)
         ' Marks the original top-up entry (type 2) voided, after the cancel's own type 4 entry has
         ' been written.
-        ValueDesignSQL.UpdateAlreadyVoidValueDesignLogInfo(clsVariable.POSDBUtil, clsVariable.POSConn, transID, transComID, 2, vdCancelPOSNo, vdCancelTransNo, _
+        ValueDesignSQL.UpdateAlreadyVoidValueDesignLogInfo(clsVariable.POSDBUtil, clsVariable.POSConn, transID, transComID, ValueDesignTypeClass.FUNCTIONTYPE_TOPUP, vdCancelPOSNo, vdCancelTransNo, _
                             clsUtilData.POSStaffData.iStaffID, strUpdateDate)
         ' The card's stored balance is replaced by the total returned after the cancel.
         ValueDesignSQL.AddOrUpdateValueCardNoDetail(clsVariable.POSDBUtil, clsVariable.POSConn, vdResponse.vCanDepResCardid, -1, cashCardInfo.TotalBalance, _
@@ -1007,7 +1007,7 @@ Module VDLinkModule
         ' The service identifies the original deal by vdCancelTransNo alone. vdCancelPOSNo is used
         ' only in the database entries below.
         vResult = APIClass.depositCancel(clsVariable.ValueDesign_Config.API_AccessKey, vDealInfo, vdCancelTransNo, intAmount, "A")
-        If API_RetrieveErrorMessageFromValueDesign(clsVariable, 4, vResult, resultText) = False Then
+        If API_RetrieveErrorMessageFromValueDesign(clsVariable, ValueDesignTypeClass.FUNCTIONTYPE_CANCELTOPUP, vResult, resultText) = False Then
             strLog = "ValueDesign - Cancel Topup - Failed : ResultCode = " & vResult.resultCode & ", ErrorMessage = " & vResult.errorMessage
             Call WriteValueDesignLogFile(clsVariable, strLog)
             retValue = False
@@ -1028,7 +1028,7 @@ Module VDLinkModule
 
             strUpdateDate = FormatDateTimeForMySQL(GetServerCurrentDateTime(clsVariable.POSDBUtil, clsVariable.POSConn))
             ValueDesignSQL.InsertValueDesignLogInfo(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSShopID, FormatDateForMySQL(clsUtilData.POSCurrentDate), _
-                                CStr(clsUtilData.POSComputerID), transID, transComID, orderDetailID, 4, clsVariable.ValueDesign_Config.TerminalID, _
+                                CStr(clsUtilData.POSComputerID), transID, transComID, orderDetailID, ValueDesignTypeClass.FUNCTIONTYPE_CANCELTOPUP, clsVariable.ValueDesign_Config.TerminalID, _
                                 vDealInfo.reqId, vResult.receiptNo, vResult.dealNo, vdCancelPOSNo, vdCancelTransNo, cardNo, _
                                 cashCardInfo.Amount, cashCardInfo.BonusAmount, cashCardInfo.PointAmount, cashCardInfo.TotalBalance, _
                                 cashCardInfo.BasicBalance, cashCardInfo.BonusBalance, cashCardInfo.CouponBalance, cashCardInfo.PointBalance, _
@@ -1038,7 +1038,7 @@ Module VDLinkModule
                                 ValueDesign_CashCard_Data.ConvertExpireDateToString(vResult.expireDatePoint), _
                                 CStr(vResult.resultCode), vResult.errorMessage, "", "", _
                                 clsUtilData.POSStaffData.iStaffID, strUpdateDate)
-            ValueDesignSQL.UpdateAlreadyVoidValueDesignLogInfo(clsVariable.POSDBUtil, clsVariable.POSConn, transID, transComID, 2, vdCancelPOSNo, vdCancelTransNo, _
+            ValueDesignSQL.UpdateAlreadyVoidValueDesignLogInfo(clsVariable.POSDBUtil, clsVariable.POSConn, transID, transComID, ValueDesignTypeClass.FUNCTIONTYPE_TOPUP, vdCancelPOSNo, vdCancelTransNo, _
                                 clsUtilData.POSStaffData.iStaffID, strUpdateDate)
             ValueDesignSQL.AddOrUpdateValueCardNoDetail(clsVariable.POSDBUtil, clsVariable.POSConn, cardNo, -1, cashCardInfo.TotalBalance, _
                                 transID, transComID, clsUtilData.POSShopID, strUpdateDate)
@@ -1079,14 +1079,14 @@ Module VDLinkModule
         If ConnectToValueDesign(clsVariable, resultText) = False Then Return False
 
         vdRequest.vCanUseReqTsmp = CreateRequestTimeStamp(clsVariable)
-        vdRequest.vCanUseReqVer = "020000"
+        vdRequest.vCanUseReqVer = ValueDesignTypeClass.VERSION
         strTemp = "0"
         vdRequest.vCanUseReqRtry = strTemp.PadLeft(4, "0"c)
         vdRequest.vCanUseReqId = CreateValueDesignRequestID(clsVariable)
         vdRequest.vCanUseReqClas = "4006"
         strTemp = clsVariable.ValueDesign_Config.TerminalID
         vdRequest.vCanUseReqTid = strTemp.PadRight(13, " "c)
-        strTemp = "0"
+        strTemp = ValueDesignTypeClass.OPERATORID
         vdRequest.vCanUseReqOpid = strTemp.PadRight(16, " "c)
         vdRequest.vCanUseReqPrm = "0095"
         strTemp = cardNo
@@ -1110,7 +1110,7 @@ Module VDLinkModule
 
         'Send Request
         vdResultCode = clsVariable.ValueDesign_Config.VDPOS.ValueCancelUseSend(vdRequest)
-        If RetrieveErrorMessageFromValueDesign(vdResultCode, 5, "", "", vdRequest.vCanUseReqErrCD, vdRequest.vCanUseReqErrMsg, resultText) = False Then
+        If RetrieveErrorMessageFromValueDesign(vdResultCode, ValueDesignTypeClass.FUNCTIONTYPE_CANCELUSE, "", "", vdRequest.vCanUseReqErrCD, vdRequest.vCanUseReqErrMsg, resultText) = False Then
             strLog = "ValueDesign - Use - Request Failed : Result = " & vdResultCode & ", ErrorCode = " & vdRequest.vCanUseReqErrCD & _
                      ", ErrorMessage = " & vdRequest.vCanUseReqErrMsg
             Call WriteValueDesignLogFile(clsVariable, strLog)
@@ -1121,7 +1121,7 @@ Module VDLinkModule
         'Receive Response
         vdResponse = Init_CancelUseRespose()
         vdResultCode = clsVariable.ValueDesign_Config.VDPOS.ValueCancelUseRecv(vdResponse)
-        If RetrieveErrorMessageFromValueDesign(vdResultCode, 5, vdResponse.vCanUseResEcd, vdResponse.vCanUseResEmsg, vdResponse.vCanUseResErrCD, vdResponse.vCanUseResErrMsg, resultText) = False Then
+        If RetrieveErrorMessageFromValueDesign(vdResultCode, ValueDesignTypeClass.FUNCTIONTYPE_CANCELUSE, vdResponse.vCanUseResEcd, vdResponse.vCanUseResEmsg, vdResponse.vCanUseResErrCD, vdResponse.vCanUseResErrMsg, resultText) = False Then
             strLog = "ValueDesign - Use - Response Failed : Result = " & vdResultCode & ", ErrorCode (Center) = " & vdResponse.vCanUseResEcd & _
                      ", ErrorMessage(Center) = " & vdResponse.vCanUseResEmsg & ", ErrorCode = " & vdResponse.vCanUseResErrCD & _
                      ", ErrorMessage = " & vdResponse.vCanUseResErrMsg
@@ -1146,7 +1146,7 @@ Module VDLinkModule
 
         strUpdateDate = FormatDateTimeForMySQL(GetServerCurrentDateTime(clsVariable.POSDBUtil, clsVariable.POSConn))
         ValueDesignSQL.InsertValueDesignLogInfo(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSShopID, FormatDateForMySQL(clsUtilData.POSCurrentDate), _
-                            CStr(clsUtilData.POSComputerID), transID, transComID, 0, 5, clsVariable.ValueDesign_Config.TerminalID, _
+                            CStr(clsUtilData.POSComputerID), transID, transComID, 0, ValueDesignTypeClass.FUNCTIONTYPE_CANCELUSE, clsVariable.ValueDesign_Config.TerminalID, _
                             vdResponse.vCanUseResId, vdResponse.vCanUseResPos, vdResponse.vCanUseResTrn, vdCancelPOSNo, vdCancelTransNo, vdResponse.vCanUseResCardid, _
                             cashCardInfo.Amount, cashCardInfo.BonusAmount, cashCardInfo.PointAmount, cashCardInfo.TotalBalance, _
                             cashCardInfo.BasicBalance, cashCardInfo.BonusBalance, cashCardInfo.CouponBalance, cashCardInfo.PointBalance, _
@@ -1155,7 +1155,7 @@ Module VDLinkModule
                             clsUtilData.POSStaffData.iStaffID, strUpdateDate)
         ' Marks the original payment entry (type 3) voided, after the cancel's own type 5 entry
         ' has been written.
-        ValueDesignSQL.UpdateAlreadyVoidValueDesignLogInfo(clsVariable.POSDBUtil, clsVariable.POSConn, transID, transComID, 3, vdCancelPOSNo, vdCancelTransNo, _
+        ValueDesignSQL.UpdateAlreadyVoidValueDesignLogInfo(clsVariable.POSDBUtil, clsVariable.POSConn, transID, transComID, ValueDesignTypeClass.FUNCTIONTYPE_USE, vdCancelPOSNo, vdCancelTransNo, _
                             clsUtilData.POSStaffData.iStaffID, strUpdateDate)
         ValueDesignSQL.AddOrUpdateValueCardNoDetail(clsVariable.POSDBUtil, clsVariable.POSConn, vdResponse.vCanUseResCardid, -1, cashCardInfo.TotalBalance, _
                             transID, transComID, clsUtilData.POSShopID, strUpdateDate)
@@ -1198,7 +1198,7 @@ Module VDLinkModule
 
         ' As with depositCancel, only vdCancelTransNo reaches the service.
         vResult = APIClass.withdrawCancel(clsVariable.ValueDesign_Config.API_AccessKey, vDealInfo, vdCancelTransNo, intAmount)
-        If API_RetrieveErrorMessageFromValueDesign(clsVariable, 5, vResult, resultText) = False Then
+        If API_RetrieveErrorMessageFromValueDesign(clsVariable, ValueDesignTypeClass.FUNCTIONTYPE_CANCELUSE, vResult, resultText) = False Then
             strLog = "ValueDesign - Cancel Use - Failed : ResultCode = " & vResult.resultCode & ", ErrorMessage = " & vResult.errorMessage
             Call WriteValueDesignLogFile(clsVariable, strLog)
             retValue = False
@@ -1219,7 +1219,7 @@ Module VDLinkModule
 
             strUpdateDate = FormatDateTimeForMySQL(GetServerCurrentDateTime(clsVariable.POSDBUtil, clsVariable.POSConn))
             ValueDesignSQL.InsertValueDesignLogInfo(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSShopID, FormatDateForMySQL(clsUtilData.POSCurrentDate), _
-                                CStr(clsUtilData.POSComputerID), transID, transComID, 0, 5, clsVariable.ValueDesign_Config.TerminalID, _
+                                CStr(clsUtilData.POSComputerID), transID, transComID, 0, ValueDesignTypeClass.FUNCTIONTYPE_CANCELUSE, clsVariable.ValueDesign_Config.TerminalID, _
                                 vDealInfo.reqId, vResult.receiptNo, vResult.dealNo, vdCancelPOSNo, vdCancelTransNo, cardNo, _
                                 cashCardInfo.Amount, cashCardInfo.BonusAmount, cashCardInfo.PointAmount, cashCardInfo.TotalBalance, _
                                 cashCardInfo.BasicBalance, cashCardInfo.BonusBalance, cashCardInfo.CouponBalance, cashCardInfo.PointBalance, _
@@ -1229,7 +1229,7 @@ Module VDLinkModule
                                 ValueDesign_CashCard_Data.ConvertExpireDateToString(vResult.expireDatePoint), _
                                 CStr(vResult.resultCode), vResult.errorMessage, "", "", _
                                 clsUtilData.POSStaffData.iStaffID, strUpdateDate)
-            ValueDesignSQL.UpdateAlreadyVoidValueDesignLogInfo(clsVariable.POSDBUtil, clsVariable.POSConn, transID, transComID, 3, vdCancelPOSNo, vdCancelTransNo, _
+            ValueDesignSQL.UpdateAlreadyVoidValueDesignLogInfo(clsVariable.POSDBUtil, clsVariable.POSConn, transID, transComID, ValueDesignTypeClass.FUNCTIONTYPE_USE, vdCancelPOSNo, vdCancelTransNo, _
                                 clsUtilData.POSStaffData.iStaffID, strUpdateDate)
             ValueDesignSQL.AddOrUpdateValueCardNoDetail(clsVariable.POSDBUtil, clsVariable.POSConn, cardNo, -1, cashCardInfo.TotalBalance, _
                                 transID, transComID, clsUtilData.POSShopID, strUpdateDate)
@@ -1457,10 +1457,10 @@ Module VDLinkModule
 
             ' Rows whose FunctionType is neither 2 nor 3 are skipped.
             Select Case dtVDTopupOrUse.Rows(i)("FunctionType")
-                Case 2
+                Case ValueDesignTypeClass.FUNCTIONTYPE_TOPUP
                     'Cancel Topup
                     If CancelTopupCashCard(clsVariable, transID, transComID, CInt(dtVDTopupOrUse.Rows(i)("OrderDetailID")), _
-                                           CStr(dtVDTopupOrUse.Rows(i)("CardID")), CDec(amount), _
+                                           CStr(dtVDTopupOrUse.Rows(i)("CardID")), amount, _
                                            CStr(dtVDTopupOrUse.Rows(i)("POSProcessNo")), _
                                            CStr(dtVDTopupOrUse.Rows(i)("TransactionNo")) _
                                            , cashCardInfo, resultText) = False Then
@@ -1470,10 +1470,10 @@ Module VDLinkModule
                         Return False
                     End If
 
-                Case 3
+                Case ValueDesignTypeClass.FUNCTIONTYPE_USE
                     'Cancel Use
                     If CancelUseCashCard(clsVariable, transID, transComID, CStr(dtVDTopupOrUse.Rows(i)("CardID")), _
-                                         CDec(amount), _
+                                         amount, _
                                          CStr(dtVDTopupOrUse.Rows(i)("POSProcessNo")), _
                                          CStr(dtVDTopupOrUse.Rows(i)("TransactionNo")), _
                                          cashCardInfo, resultText) = False Then

@@ -50,7 +50,7 @@ Friend Class ValueDesignSQL
     Public Shared Function InsertValueDesignLogInfo(ByVal dbUtil As CDBUtil, ByVal objCnn As MySql.Data.MySqlClient.MySqlConnection, _
                                     ByVal shopID As Integer, ByVal saleDate As String, ByVal fromComputerID As String, _
                                     ByVal transID As Integer, ByVal transComID As Integer, ByVal orderDetailID As Integer, _
-                                    ByVal functionType As Integer, ByVal terimalID As String, ByVal requestID As String, _
+                                    ByVal functionType As Integer, ByVal terminalID As String, ByVal requestID As String, _
                                     ByVal vdPOSNo As String, ByVal vdTransNo As String, ByVal refVDPOSNo As String, _
                                     ByVal refVDTransNo As String, ByVal cardID As String, _
                                     ByVal amount As Decimal, ByVal bonusAmount As Decimal, ByVal pointAmount As Decimal, _
@@ -72,7 +72,7 @@ Friend Class ValueDesignSQL
                             "ErrorMessage, ErrorCode_Center, ErrorMessage_Center, IsAlreadyVoid, " & _
                             "FromComputerID, UpdateStaffID, UpdateDate, InsertDateTime) VALUES (" & _
                             shopID & ", " & saleDate & ", " & functionType & ", " & transID & ", " & transComID & ", " & _
-                            orderDetailID & ", '" & ReplaceSuitableStringForSQL(terimalID) & "', '" & ReplaceSuitableStringForSQL(requestID) & "', '" & _
+                            orderDetailID & ", '" & ReplaceSuitableStringForSQL(terminalID) & "', '" & ReplaceSuitableStringForSQL(requestID) & "', '" & _
                             ReplaceSuitableStringForSQL(vdPOSNo) & "', '" & ReplaceSuitableStringForSQL(vdTransNo) & "', '" & ReplaceSuitableStringForSQL(refVDPOSNo) & "', '" & _
                             ReplaceSuitableStringForSQL(refVDTransNo) & "', '" & ReplaceSuitableStringForSQL(cardID) & "', " & _
                             amount & ", " & bonusAmount & ", " & pointAmount & ", " & _
@@ -82,7 +82,7 @@ Friend Class ValueDesignSQL
                             ReplaceSuitableStringForSQL(couponExpDate) & "', '" & ReplaceSuitableStringForSQL(pointExpDate) & "', '" & _
                             ReplaceSuitableStringForSQL(errorCode) & "', '" & ReplaceSuitableStringForSQL(errorMessage) & "', '" & _
                             ReplaceSuitableStringForSQL(errorCodeCenter) & "', '" & ReplaceSuitableStringForSQL(errorMessageCenter) & "', " & _
-                            0 & ", " & fromComputerID & ", " & insertStaffID & ", " & insertDateTime & ", " & insertDateTime & ") "
+                            ValueDesignTypeClass.ISALREADYVOID_NO & ", " & fromComputerID & ", " & insertStaffID & ", " & insertDateTime & ", " & insertDateTime & ") "
 
         Return dbUtil.sqlExecute(sql, objCnn)
     End Function
@@ -92,7 +92,7 @@ Friend Class ValueDesignSQL
     ''' ValueDesign numbers. updateDate is joined unquoted.
     ''' </summary>
     Public Shared Function UpdateAlreadyVoidValueDesignLogInfo(ByVal dbUtil As CDBUtil, ByVal objCnn As MySqlConnection, ByVal transID As Integer, ByVal transComID As Integer, ByVal functionType As Integer, ByVal vdPOSNo As String, ByVal vdTransNo As String, ByVal updateStaffID As Integer, ByVal updateDate As String) As Integer
-        Dim sql As String = "Update ValueDesign_LogInfo Set IsAlreadyVoid = " & 1 & ", UpdateStaffID = " & updateStaffID & ", " & _
+        Dim sql As String = "Update ValueDesign_LogInfo Set IsAlreadyVoid = " & ValueDesignTypeClass.ISALREADYVOID_YES & ", UpdateStaffID = " & updateStaffID & ", " & _
                             "UpdateDate = " & updateDate & " Where TransactionID = " & transID & " AND ComputerID = " & transComID & " AND FunctionType = " & functionType & " AND " & _
                             " POSProcessNo = '" & ReplaceSuitableStringForSQL(vdPOSNo) & "' AND TransactionNo = '" & ReplaceSuitableStringForSQL(vdTransNo) & "' "
 
@@ -109,13 +109,13 @@ Friend Class ValueDesignSQL
         ' 0; //VD is Server Not Ready
         ' 99; //VD is Startup POS
 
-        Dim sqlWhere As String = " ((FunctionType IN (" & 2 & ", " & 3 & ") AND IsAlreadyVoid = " & 1 & ") OR " & _
-                                " (FunctionType IN (" & 4 & ", " & 5 & ") AND IsAlreadyVoid = " & 0 & ")) "
+        Dim sqlWhere As String = " ((FunctionType IN (" & ValueDesignTypeClass.FUNCTIONTYPE_TOPUP & ", " & ValueDesignTypeClass.FUNCTIONTYPE_USE & ") AND IsAlreadyVoid = " & ValueDesignTypeClass.ISALREADYVOID_YES & ") OR " & _
+                                " (FunctionType IN (" & ValueDesignTypeClass.FUNCTIONTYPE_CANCELTOPUP & ", " & ValueDesignTypeClass.FUNCTIONTYPE_CANCELUSE & ") AND IsAlreadyVoid = " & ValueDesignTypeClass.ISALREADYVOID_NO & ")) "
 
         ' At bill close, IsAlreadyVoid becomes 2 for rows of this bill that are type 2/3 and
         ' already marked 1, and for type 4/5 rows still at 0. Rows in other states keep their
         ' value.
-        Dim sql As String = "Update ValueDesign_LogInfo Set IsAlreadyVoid = " & 2 & ", UpdateStaffID = " & updateStaffID & ", " & _
+        Dim sql As String = "Update ValueDesign_LogInfo Set IsAlreadyVoid = " & ValueDesignTypeClass.ISALREADYVOID_BEFORECLOSEBILL & ", UpdateStaffID = " & updateStaffID & ", " & _
          "UpdateDate = " & updateDate & " Where TransactionID = " & transID & " AND ComputerID = " & transComID & " AND " & sqlWhere
 
         ' Runs inside the caller's transaction, so it commits or rolls back with the bill.
@@ -127,7 +127,7 @@ Friend Class ValueDesignSQL
     ''' here, so query errors reach the caller.
     ''' </summary>
     Public Shared Function GetTopupOrPaymentLogForVoid(ByVal dbUtil As CDBUtil, ByVal objCnn As MySqlConnection, ByVal transID As Integer, ByVal transComID As Integer) As DataTable
-        Dim groupTypeString As String = 2 & ", " & 3             ' 2 = Activate, 3 = Reload,
+        Dim groupTypeString As String = ValueDesignTypeClass.FUNCTIONTYPE_TOPUP & ", " & ValueDesignTypeClass.FUNCTIONTYPE_USE
 
         Dim sql As String = "Select * From ValueDesign_LogInfo Where TransactionID = " & transID & " AND ComputerID = " & transComID & " AND " & _
                             " IsAlreadyVoid = 0 AND FunctionType IN (" & groupTypeString & ") Order By InsertDateTime "
@@ -137,7 +137,7 @@ Friend Class ValueDesignSQL
 
     ' FunctionType : 2 = Activate แต่ต้องเป็นการ Activate จาก Normal Card ไป To Value Card (CardChangeType = 2 รายการใน ValueDesign_CardChangeLog พวก Print Student smart Card) 
     Public Shared Function GetTopupLogForDeleteOrder(ByVal dbUtil As CDBUtil, ByVal objCnn As MySqlConnection, ByVal transID As Integer, ByVal transComID As Integer, ByVal groupOfDelOrderID As String) As DataTable
-        Dim groupTypeString As String = CStr(2)             ' 2 = Activate, 
+        Dim groupTypeString As String = ValueDesignTypeClass.FUNCTIONTYPE_TOPUP
 
         ' groupOfDelOrderID is joined as-is into IN (...). It must be a comma list of numbers such
         ' as "12, 15"; an empty string gives "IN ()", which MySQL rejects.
@@ -154,7 +154,7 @@ Friend Class ValueDesignSQL
         Dim sql As String = "Select CardID, Amount, BonusAmount, TotalBalance, BasicBalance, " & _
                             "BonusBalance, InsertDateTime, FunctionType, 0 as AlreadyProcess From ValueDesign_LogInfo Where TransactionID = " & _
                             transID & " AND ComputerID = " & transComID & " AND FunctionType IN (" & groupOfFunctionType & ") AND " & _
-                            " IsAlreadyVoid <> " & 2 & " " & _
+                            " IsAlreadyVoid <> " & ValueDesignTypeClass.ISALREADYVOID_BEFORECLOSEBILL & " " & _
                             " Order By CardID, InsertDateTime "
 
         Return dbUtil.List(sql, objCnn)

@@ -43,8 +43,7 @@ Friend Class frmPayByValueDesignCashCard
         SetTextInControl()
         ' Sets the outer size after InitializeComponent, so it overrides the client size set in
         ' the designer.
-        Dim frmSize As New Size(FORM_WIDTH, FORM_HEIGHT)
-        Me.Size = frmSize
+        Me.Size = New Size(FORM_WIDTH, FORM_HEIGHT)
 
         _transDetail = transDetail
         _authorizeStaffID = authoStaffID

@@ -15,14 +15,13 @@ Friend Class frmValueDesignCashCardCheckBalance
 
     Public Sub New(ByVal clsGlobalVariable As ClassGlobalVariable)
         InitializeComponent()
-        Dim Reso As Size = New Size(FORM_WIDTH, FORM_HEIGHT)
-        Me.Size = Reso
+        Me.Size = New Size(FORM_WIDTH, FORM_HEIGHT)
         clsVariable = clsGlobalVariable
         SetTextInControl()
     End Sub
 
 
-    Private Sub txtPrepaidCardNo_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtCashCardNo.KeyPress
+    Private Sub txtCashCardNo_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtCashCardNo.KeyPress
         Select Case e.KeyChar
             Case Chr(Keys.Enter)
                 ' With the input lock on, a number entered outside the allowed time is discarded;
@@ -37,7 +36,7 @@ Friend Class frmValueDesignCashCardCheckBalance
         End Select
     End Sub
 
-    Private Sub txtPrepaidCardNo_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtCashCardNo.TextChanged
+    Private Sub txtCashCardNo_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtCashCardNo.TextChanged
         If clsUtilData.POSLockInputMember > 0 Then
             Dim iLen As Integer = Len(txtCashCardNo.Text)
 
