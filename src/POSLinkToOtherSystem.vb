@@ -165,12 +165,8 @@ Public Class POSLinkToOtherSystem
     End Function
 
     Public Function ValueDesign_GetTopupOrPaymentLogForVoid(ByVal transID As Integer, ByVal transComID As Integer) As DataTable
-        Try
-            Return ValueDesignSQL.GetTopupOrPaymentLogForVoid(clsVariable.POSDBUtil, clsVariable.POSConn, transID, transComID)
-        Catch ex As Exception
-            ' A failed read is passed on: an empty table would void nothing and report success.
-            Throw
-        End Try
+        ' A failed read is passed on: an empty table would void nothing and report success.
+        Return ValueDesignSQL.GetTopupOrPaymentLogForVoid(clsVariable.POSDBUtil, clsVariable.POSConn, transID, transComID)
     End Function
 
     Public Function ValueDesign_VoidTopupOrUseCashCard(ByVal transID As Integer, ByVal transComID As Integer, ByVal dtValueDesignTopupOrPayment As DataTable, ByRef resultText As String) As Boolean
@@ -223,9 +219,9 @@ Public Class POSLinkToOtherSystem
     Public Function ValueDesign_CashCardInfoForPrintReceipt(ByVal transID As Integer, ByVal transComID As Integer, ByVal isForVoid As Boolean) As DataTable
         Dim txtType As String
         If isForVoid Then
-            txtType = CStr(4) & ", " & CStr(5)
+            txtType = ValueDesignTypeClass.FUNCTIONTYPE_CANCELTOPUP & ", " & ValueDesignTypeClass.FUNCTIONTYPE_CANCELUSE
         Else
-            txtType = CStr(2) & ", " & CStr(3)
+            txtType = ValueDesignTypeClass.FUNCTIONTYPE_TOPUP & ", " & ValueDesignTypeClass.FUNCTIONTYPE_USE
         End If
         Return ValueDesignSQL.GetCashCardLogForPrintReceipt(clsVariable.POSDBUtil, clsVariable.POSConn, transID, transComID, txtType)
     End Function
@@ -239,7 +235,7 @@ Public Class POSLinkToOtherSystem
 #Region "iNetLoga"
 
     Public Function iNetLoga_SearchMember(ByVal searchCode As String, ByRef resultMemberInfo As iNetLoga_MemberInfo_Data, ByRef resultText As String) As Boolean
-        Return iNetLogaLinkModule.SearchMemberFromLoga(clsVariable, 3, searchCode, True, resultMemberInfo, resultText)
+        Return iNetLogaLinkModule.SearchMemberFromLoga(clsVariable, iNetLogaAPI_APIType.SearchMember, searchCode, True, resultMemberInfo, resultText)
     End Function
 
     Public Function iNetLoga_AddNewMemberInfoFromLogaToDB(ByVal logaMemberInfo As iNetLoga_MemberInfo_Data, ByRef newMemberID As Integer) As Boolean
@@ -252,23 +248,23 @@ Public Class POSLinkToOtherSystem
     End Function
 
     Public Function iNetLoga_AddNewMember(ByVal memberCode As String, ByVal mobileNo As String, ByVal firstName As String, ByVal lastName As String, ByVal birthDay As DateTime, ByVal address As String, ByRef resultMemberInfo As iNetLoga_MemberInfo_Data, ByRef resultText As String) As Boolean
-        Return iNetLogaLinkModule.AddMemberToLoga(clsVariable, 4, memberCode, mobileNo, firstName, lastName, birthDay, address, resultMemberInfo, resultText)
+        Return iNetLogaLinkModule.AddMemberToLoga(clsVariable, iNetLogaAPI_APIType.AddMember, memberCode, mobileNo, firstName, lastName, birthDay, address, resultMemberInfo, resultText)
     End Function
 
     Public Function iNetLoga_SendNewPoint(ByVal memberCard_UID As String, ByVal memberCard_PCardID As String, ByVal rewardPoint As Decimal, ByVal receiptNo As String, ByRef loga_MemberInfo As iNetLoga_MemberInfo_Data, ByRef resultText As String) As Boolean
-        Return iNetLogaLinkModule.SendRewardOrVoidRedeemPointDataToLoga(clsVariable, 5, memberCard_UID, memberCard_PCardID, rewardPoint, receiptNo, loga_MemberInfo, resultText)
+        Return iNetLogaLinkModule.SendRewardOrVoidRedeemPointDataToLoga(clsVariable, iNetLogaAPI_APIType.AddPoint, memberCard_UID, memberCard_PCardID, rewardPoint, receiptNo, loga_MemberInfo, resultText)
     End Function
 
     Public Function iNetLoga_VoidRewardPoint(ByVal memberCard_UID As String, ByVal memberCard_PCardID As String, ByVal rewardPoint As Decimal, ByVal receiptNo As String, ByRef loga_VoidRewardInfo As iNetLoga_VoidMemberRewardPoint_Data, ByRef resultText As String) As Boolean
-        Return iNetLogaLinkModule.VoidRewardOrUseRedeemPointDataToLoga(clsVariable, 6, memberCard_UID, memberCard_PCardID, rewardPoint, receiptNo, loga_VoidRewardInfo, resultText)
+        Return iNetLogaLinkModule.VoidRewardOrUseRedeemPointDataToLoga(clsVariable, iNetLogaAPI_APIType.VoidRewardedPoint, memberCard_UID, memberCard_PCardID, rewardPoint, receiptNo, loga_VoidRewardInfo, resultText)
     End Function
 
     Public Function iNetLoga_Redeem_UsePoint(ByVal memberCard_UID As String, ByVal memberCard_PCardID As String, ByVal rewardPoint As Decimal, ByVal receiptNo As String, ByRef loga_UseRedeemMemberInfo As iNetLoga_VoidMemberRewardPoint_Data, ByRef resultText As String) As Boolean
-        Return iNetLogaLinkModule.VoidRewardOrUseRedeemPointDataToLoga(clsVariable, 7, memberCard_UID, memberCard_PCardID, rewardPoint, receiptNo, loga_UseRedeemMemberInfo, resultText)
+        Return iNetLogaLinkModule.VoidRewardOrUseRedeemPointDataToLoga(clsVariable, iNetLogaAPI_APIType.UsePoint, memberCard_UID, memberCard_PCardID, rewardPoint, receiptNo, loga_UseRedeemMemberInfo, resultText)
     End Function
 
     Public Function iNetLoga_VoidRedeemPoint(ByVal memberCard_UID As String, ByVal memberCard_PCardID As String, ByVal rewardPoint As Decimal, ByVal receiptNo As String, ByRef loga_VoidRedeemInfo As iNetLoga_MemberInfo_Data, ByRef resultText As String) As Boolean
-        Return iNetLogaLinkModule.SendRewardOrVoidRedeemPointDataToLoga(clsVariable, 8, memberCard_UID, memberCard_PCardID, rewardPoint, receiptNo, loga_VoidRedeemInfo, resultText)
+        Return iNetLogaLinkModule.SendRewardOrVoidRedeemPointDataToLoga(clsVariable, iNetLogaAPI_APIType.VoidRedeemedPoint, memberCard_UID, memberCard_PCardID, rewardPoint, receiptNo, loga_VoidRedeemInfo, resultText)
     End Function
 
     Public Function iNetLoga_RetreiveMobileNo(ByVal loga_MemberInfo As iNetLoga_MemberInfo_Data) As String
@@ -281,7 +277,7 @@ Public Class POSLinkToOtherSystem
 
     Public Sub iNetLoga_LogOutWhenExitProgram()
         Dim resultText As String = ""
-        iNetLogaLinkModule.LogInOrLogOutFromLoga(clsVariable, 2, resultText)
+        iNetLogaLinkModule.LogInOrLogOutFromLoga(clsVariable, iNetLogaAPI_APIType.LogOut, resultText)
     End Sub
 
 #End Region

@@ -185,7 +185,7 @@ Module iNetLogaLinkModule
     Friend Function SearchMemberFromLoga(ByVal clsVariable As ClassGlobalVariable, ByVal apiType As Integer, ByVal searchCode As String, ByVal isDisplayErrorMessage As Boolean, ByRef searchLogaMemberInfo As iNetLoga_MemberInfo_Data, ByRef resultText As String) As Boolean
         Dim result, notFoundUID As Boolean
         Dim url, postValueString, jsonResultString As String
-        Dim msg, memberMobleNo As String
+        Dim msg, memberMobileNo As String
 
         ' Every call signs in first. When a session already exists, this returns at once.
         If LogInOrLogOutFromLoga(clsVariable, iNetLogaAPI_APIType.LogIn, resultText) = False Then
@@ -268,7 +268,7 @@ Module iNetLogaLinkModule
             ' falls through to the second identifier. When the POST itself failed, logaResponse is
             ' still the empty object created above, and this test stays False.
             If tryIdenCodeType = 0 And _
-               logaResponse.code = "251" Then 'ไม่พบข้อมูล
+               logaResponse.code = iNetLogaTypeClass.RESULT_MESSAGE_MEMBERNOTFOUND Then 'ไม่พบข้อมูล
 
                 notFoundUID = True
 
@@ -307,11 +307,11 @@ Module iNetLogaLinkModule
         searchLogaMemberInfo = logaResponse.data
 
         ' Validate Member has Moblie No. or not
-        memberMobleNo = GetMobileNoFromLogaMemberInfo(clsVariable, searchLogaMemberInfo.user_info.tel)
+        memberMobileNo = GetMobileNoFromLogaMemberInfo(clsVariable, searchLogaMemberInfo.user_info.tel)
 
         ' A member found without a mobile number still makes the search return False, because
         ' callers rely on the mobile number as the local member key.
-        If memberMobleNo = "" Then
+        If memberMobileNo = "" Then
             If isDisplayErrorMessage = True Then
                 msg = POSLanguageFunction.GetLanguageText(80, 5, "ไม่พบข้อมูลเบอร์มือถือ กรุณาทำการ update ข้อมูลสมาชิกก่อน")
                 POSFrontAuthorizeAndMessage.MessageDialog(msg, "", MessageBoxIcon.Exclamation)
@@ -322,7 +322,7 @@ Module iNetLogaLinkModule
 
         End If
 
-        WriteiNetLogaLogFile(clsVariable, "iNetLog - SearchMember - Member MobileNo. = " & memberMobleNo, "")
+        WriteiNetLogaLogFile(clsVariable, "iNetLog - SearchMember - Member MobileNo. = " & memberMobileNo, "")
         WriteiNetLogaLogFile(clsVariable, "iNetLog - SearchMember - Finish", " ")
 
         resultText = ""
@@ -658,34 +658,34 @@ Module iNetLogaLinkModule
                                                   ByVal apiType As Integer, _
                                                   ByRef resultText As String) As Boolean
         Select Case code
-            Case "200"
+            Case iNetLogaTypeClass.RESULT_MESSAGE_OK
                 'Pass, continue to next step
                 resultText = ""
                 Return True
 
-            Case "400"
+            Case iNetLogaTypeClass.RESULT_MESSAGE_ERROR
                 resultText = message
                 Return False
 
-            Case "241"
+            Case iNetLogaTypeClass.RESULT_MESSAGE_INVALIDINPUT
                 resultText = message
                 Return False
 
-            Case "253"
+            Case iNetLogaTypeClass.RESULT_MESSAGE_MEMBERALREADYEXIST
                 resultText = POSLanguageFunction.GetLanguageText(80, 2, "สมาชิกนี้มีอยู่แล้ว")
                 Return False
 
-            Case "251"
+            Case iNetLogaTypeClass.RESULT_MESSAGE_MEMBERNOTFOUND
                 resultText = POSLanguageFunction.GetLanguageText(80, 3, "ไม่พบข้อมูลสมาชิกที่ค้นหา")
                 Return False
 
-            Case "481"
+            Case iNetLogaTypeClass.RESULT_MESSAGE_MOBILENUMBERALREADYEXIST
                 resultText = POSLanguageFunction.GetLanguageText(80, 4, "เบอร์มือถือนี้มีอยู่ในระบบแล้ว")
                 Return False
 
             ' 411 during sign-in or sign-out means the configured credentials were refused, so a
             ' fixed text replaces the server message.
-            Case "411"
+            Case iNetLogaTypeClass.RESULT_MESSAGE_INVALIDUSERNAMEPASSWORD
                 Select Case apiType
                     Case iNetLogaAPI_APIType.LogIn, iNetLogaAPI_APIType.LogOut
                         resultText = "Invalid User Name or Password to link to Loga system."
@@ -715,10 +715,10 @@ Module iNetLogaLinkModule
         Dim nowDateString As String
         nowDateString = pRoMiSeUtil.FormatDateTimeForMySQL(POSDBSQLFront.POSUtilSQL.GetServerCurrentDateTime(clsVariable.POSDBUtil, clsVariable.POSConn))
 
-        Dim newAuthReleaseWS As New System.Net.WebClient
+        Dim client As New System.Net.WebClient
         ' The body is sent as a form-encoded string in UTF-8.
-        newAuthReleaseWS.Headers("Content-type") = "application/x-www-form-urlencoded"
-        newAuthReleaseWS.Encoding = System.Text.Encoding.UTF8
+        client.Headers("Content-type") = "application/x-www-form-urlencoded"
+        client.Encoding = System.Text.Encoding.UTF8
 
         Dim response As String
         Dim logDataString As String
@@ -739,11 +739,8 @@ Module iNetLogaLinkModule
         End Select
         WriteiNetLogaLogFile(clsVariable, logDataString, "")
 
-        postValueString = POSTValueString
         Try
-            Dim intCState As Integer = apiType
-
-            response = newAuthReleaseWS.UploadString(url, "POST", postValueString)
+            response = client.UploadString(url, "POST", POSTValueString)
             logDataString = "Result : " & MaskSecretsForLog(response)
             WriteiNetLogaLogFile(clsVariable, logDataString, "")
 
@@ -872,7 +869,7 @@ Module iNetLogaLinkModule
         '===============================================================================
         If addUpdateMemberID = -1 Then
             ' The new ID is taken before the transaction starts and is used only when inserting.
-            newMemberID = pRoMiSeIDAndCode.pRoMiSeIDAndCode.GetNewID((clsVariable.POSDBUtil), clsVariable.POSConn, clsUtilData.POSShopID, pRoMiSeIDAndCode.pRoMiSeIDAndCode.IDRangeType.rMemberID)
+            newMemberID = pRoMiSeIDAndCode.pRoMiSeIDAndCode.GetNewID(clsVariable.POSDBUtil, clsVariable.POSConn, clsUtilData.POSShopID, pRoMiSeIDAndCode.pRoMiSeIDAndCode.IDRangeType.rMemberID)
         End If
         memberMobile = GetMobileNoFromLogaMemberInfo(clsVariable, logaMemberInfo.user_info.tel)
 
@@ -886,7 +883,7 @@ Module iNetLogaLinkModule
             ' be read.
             memberBirthdayString = "NULL"
         Else
-            memberBirthdayString = FormatDateForMySQL((birthDay))
+            memberBirthdayString = FormatDateForMySQL(birthDay)
         End If
 
         If logaMemberInfo.user_info.mail Is Nothing Then
@@ -961,7 +958,7 @@ Module iNetLogaLinkModule
         resultText = ""
         currentPoint = 0.0
 
-        resultTable = POSDBSQLFront.POSMemberStaff.GetMemberDetail(clsVariable.POSDBUtil, clsVariable.POSConn, CInt(memberID))
+        resultTable = POSDBSQLFront.POSMemberStaff.GetMemberDetail(clsVariable.POSDBUtil, clsVariable.POSConn, memberID)
         If resultTable.Rows.Count = 0 Then
             Return True
 

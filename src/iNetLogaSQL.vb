@@ -22,7 +22,7 @@ Friend Class iNetLogaSQL
         Return dbUtil.List(sql, objCnn)
     End Function
 
-    Friend Shared Function GetiNetLoagTestJSon(ByVal dbUtil As CDBUtil, ByVal objCnn As MySqlConnection, ByVal apiType As Integer) As String
+    Friend Shared Function GetiNetLogaTestJSon(ByVal dbUtil As CDBUtil, ByVal objCnn As MySqlConnection, ByVal apiType As Integer) As String
         Dim dt As DataTable
         Dim sql As String
         sql = "Select * From iNetLoga_TestJSon Where APIType = " & apiType
